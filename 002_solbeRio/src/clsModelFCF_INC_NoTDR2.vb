@@ -1,0 +1,41 @@
+Public Class clsModelFCF_INC_NoTDR2
+    Inherits clsModelDiv2
+
+    Public Overrides Function needsRate2() As Boolean
+        Return True
+    End Function
+    Public Overrides Function hasDetails() As Boolean
+        Return True
+    End Function
+    Public Overrides Sub showDetails(ByVal cSecurity As clsSecurity, ByVal frm As frmSupport, ByVal strLabel As String)
+        Call twoStageDetails(cSecurity, frm, False, strLabel)
+    End Sub
+
+    Public Overrides Sub reCalcDiv(ByVal cSecurity As clsSecurity, ByVal grd As clsGrdData, ByVal clearGrid As Boolean)
+        ' PURPOSE: reCalcDiv 
+        Dim Value1, DFCFE As Single
+
+        setGrid("Net Income", cSecurity.getValue("Net Income"), grd, inputColor)
+        setGrid("Add Depreciation and Amortization", cSecurity.getValue("Add Depreciation and Amortization"), grd, inputColor)
+        setGrid("Other Adjustments", cSecurity.getValue("Other Adjustments"), grd, inputColor)
+
+        Value1 = cSecurity.getValue("Net Income")
+        If steadyState = True Then secondStageInitValue = Value1 Else secondStageInitValue = 0
+
+        Value1 = Value1 + cSecurity.getValue("Add Depreciation and Amortization") + cSecurity.getValue("Other Adjustments")
+        setGrid("Gross Cash Flow to Equity", Value1, grd, imputedColor)
+        setGrid("Less Capital Expenditures", cSecurity.getValue("Less Capital Expenditures"), grd, inputColor)
+        setGrid("Less Change in Working Capital", cSecurity.getValue("Less Change in Working Capital"), grd, inputColor)
+        setGrid("Add Change in Principal Amounts", cSecurity.getValue("Add Change in Principal Amounts"), grd, inputColor)
+        DFCFE = Value1 + cSecurity.getValue("Add Change in Principal Amounts")
+        DFCFE = DFCFE - cSecurity.getValue("Less Capital Expenditures")
+        DFCFE = DFCFE - cSecurity.getValue("Less Change in Working Capital")
+        setGrid("Derived Free Cash Flow to Equity", DFCFE, grd, imputedColor)
+        Call cSecurity.setImputedValue("Annual Dividend", DFCFE)
+    End Sub
+    Public Overrides Sub reCalcGrowthRate(ByVal cSecurity As clsSecurity, ByVal grd As clsGrdData, ByVal clearGrid As Boolean)
+        Call MyBase.reCalcGrowthRate1(cSecurity, grd, clearGrid)
+        setGrid("Stage 2 Growth Rate", cSecurity.getValue("Stage 2 Growth Rate"), grd, inputColor)
+        setGrid("Years in Stage 1", cSecurity.getValue("Years in Stage 1"), grd, inputColor)
+    End Sub
+End Class

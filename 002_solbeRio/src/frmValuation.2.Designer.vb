@@ -1,0 +1,53 @@
+Partial Class frmValuation
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
+    Friend WithEvents cmbSecurity As System.Windows.Forms.ComboBox
+    Friend WithEvents TreeView1 As System.Windows.Forms.TreeView
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents tvDisc1 As System.Windows.Forms.TreeView
+    Friend WithEvents tvDisc2 As System.Windows.Forms.TreeView
+    Friend WithEvents lblModel As System.Windows.Forms.Label
+    Friend WithEvents cmdCalculate As System.Windows.Forms.Button
+    Friend WithEvents lblStatus As System.Windows.Forms.Label
+    Friend WithEvents splitUpDown As System.Windows.Forms.SplitContainer
+    Friend WithEvents splitTop As System.Windows.Forms.SplitContainer
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents browserRight As System.Windows.Forms.WebBrowser
+    Friend WithEvents browserTips As System.Windows.Forms.WebBrowser
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents ImageList2 As System.Windows.Forms.ImageList
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents btnSubset As System.Windows.Forms.Button
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btnCalculateAll As System.Windows.Forms.Button
+    Friend WithEvents splitTextbook As System.Windows.Forms.SplitContainer
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents splitBottom As System.Windows.Forms.SplitContainer
+    Friend WithEvents cmbDataSet As System.Windows.Forms.ComboBox
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents btnPasteExcel As System.Windows.Forms.Button
+    Friend WithEvents btnExportExcel As System.Windows.Forms.Button
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DatasetsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OptionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CopySelectionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CopyAllToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CopyFieldNamesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UpdateQuoteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GuideToValuationTutorToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class
