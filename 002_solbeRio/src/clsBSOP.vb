@@ -26,7 +26,7 @@ Public Class clsBSOP
     'Temporal assignments to simplify handling of puts vs calls
     Private cPutMinusOne As Int32
 
-    Public Property baseDate() As Date
+    Public Property baseDate() As Date Implements modValuation.IOptionAnalytics.baseDate
         Get
             Return myBaseDate
         End Get
@@ -50,36 +50,36 @@ Public Class clsBSOP
     Private cOpCalcTrino As Int32 = 2
     Private myBaseDate As String
 
-    <ComponentModel.Description("Returns the internal code for a put option")> _
+    <System.ComponentModel.Description("Returns the internal code for a put option")> _
 Public ReadOnly Property typePut() As Int32
         Get
             Return cTypePutOption
         End Get
     End Property
 
-    <ComponentModel.Description("Returns the internal code for a call option")> _
+    <System.ComponentModel.Description("Returns the internal code for a call option")> _
 Public ReadOnly Property typeCall() As Int32
         Get
             Return cTypeCallOption
         End Get
     End Property
 
-    <ComponentModel.Description("Returns the internal code for an American option")> _
+    <System.ComponentModel.Description("Returns the internal code for an American option")> _
     Public ReadOnly Property styleAmerican() As Int32
         Get
             Return cAmericanOption
         End Get
     End Property
 
-    <ComponentModel.Description("Returns the internal code for aa European option")> _
+    <System.ComponentModel.Description("Returns the internal code for aa European option")> _
     Public ReadOnly Property styleEuropean() As Int32
         Get
             Return cEuropeanOption
         End Get
     End Property
 
-    <ComponentModel.Description("Gets/Sets Option Type: Put or Call")> _
-    Public Property optionType() As Int32
+    <System.ComponentModel.Description("Gets/Sets Option Type: Put or Call")> _
+    Public Property optionType() As Int32 Implements modValuation.IOptionAnalytics.optionType
         Get
             Return myOptionType
         End Get
@@ -98,8 +98,8 @@ Public ReadOnly Property typeCall() As Int32
         End Set
     End Property
 
-    <ComponentModel.Description("Gets/Sets Option Style: American or European")> _
-    Public Property optionStyle() As Int32
+    <System.ComponentModel.Description("Gets/Sets Option Style: American or European")> _
+    Public Property optionStyle() As Int32 Implements modValuation.IOptionAnalytics.optionStyle
         Get
             Return myOptionStyle
         End Get
@@ -108,7 +108,7 @@ Public ReadOnly Property typeCall() As Int32
         End Set
     End Property
 
-    Public Property strikePrice() As Single
+    Public Property strikePrice() As Single Implements modValuation.IOptionAnalytics.strikePrice
         Get
             Return myStrikePrice
         End Get
@@ -117,7 +117,7 @@ Public ReadOnly Property typeCall() As Int32
         End Set
     End Property
 
-    Public Property volatility() As Single
+    Public Property volatility() As Single Implements modValuation.IOptionAnalytics.volatility
         Get
             Return myVolatility
         End Get
@@ -126,7 +126,7 @@ Public ReadOnly Property typeCall() As Int32
         End Set
     End Property
 
-    Public Property riskFree() As Single
+    Public Property riskFree() As Single Implements modValuation.IOptionAnalytics.riskFree
         Get
             Return myRiskFree
         End Get
@@ -135,7 +135,7 @@ Public ReadOnly Property typeCall() As Int32
         End Set
     End Property
 
-    Public Property maturity() As Single
+    Public Property maturity() As Single Implements modValuation.IOptionAnalytics.maturity
         Get
             Return myMaturity
         End Get
@@ -144,7 +144,7 @@ Public ReadOnly Property typeCall() As Int32
         End Set
     End Property
 
-    Public Property maturityDate() As Date
+    Public Property maturityDate() As Date Implements modValuation.IOptionAnalytics.maturityDate
         Get
             Return myDtMaturity
         End Get
@@ -163,7 +163,7 @@ Public ReadOnly Property typeCall() As Int32
         End Set
     End Property
 
-    Public Property divYld() As Single
+    Public Property divYld() As Single Implements modValuation.IOptionAnalytics.divYld
         Get
             Return myDivYield
         End Get
@@ -172,7 +172,7 @@ Public ReadOnly Property typeCall() As Int32
         End Set
     End Property
 
-    Public Property underlyingPrice() As Single
+    Public Property underlyingPrice() As Single Implements modValuation.IOptionAnalytics.underlyingPrice
         Get
             Return myUnderlyingPrice
         End Get
@@ -181,7 +181,7 @@ Public ReadOnly Property typeCall() As Int32
         End Set
     End Property
 
-    Public Property optionPrice() As Single
+    Public Property optionPrice() As Single Implements modValuation.IOptionAnalytics.optionPrice
         Get
             Return myOptionPrice
         End Get
@@ -256,7 +256,7 @@ Public ReadOnly Property typeCall() As Int32
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function price() As Single
+    Public Function price() As Single Implements modValuation.IOptionAnalytics.price
         Dim numD1 As Single
         Dim numD2 As Single
         Dim numerPayoff As Single
@@ -283,7 +283,7 @@ Public ReadOnly Property typeCall() As Int32
     End Function
 
 
-    Public Function delta() As Single
+    Public Function delta() As Single Implements modValuation.IOptionAnalytics.delta
         Dim myArg As Single
         Dim numerPayoff As Single
 
@@ -301,7 +301,7 @@ Public ReadOnly Property typeCall() As Int32
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function gamma() As Single
+    Public Function gamma() As Single Implements modValuation.IOptionAnalytics.gamma
         Dim myArg As Single
         Dim marginalPayoff As Single
 
@@ -310,12 +310,12 @@ Public ReadOnly Property typeCall() As Int32
         myArg = myArg + (myRiskFree - myDivYield + myVolatility * myVolatility / 2) * myMaturity
         myArg = myArg / (myVolatility * Math.Sqrt(myMaturity))
 
-        marginalPayoff = (1.0 / Math.Sqrt(2 * 3.141516)) * (Math.Exp(-0.5 * myArg * myArg))
+        marginalPayoff = (1.0 / Math.Sqrt(2 * Math.PI)) * (Math.Exp(-0.5 * myArg * myArg))
 
         Return marginalPayoff * Math.Exp(-myDivYield * myMaturity) / (myUnderlyingPrice * myVolatility * Math.Sqrt(myMaturity))
     End Function
 
-    Public Function vega() As Single
+    Public Function vega() As Single Implements modValuation.IOptionAnalytics.vega
         Dim myArg As Single
         Dim marginalPayoff As Single
 
@@ -323,14 +323,14 @@ Public ReadOnly Property typeCall() As Int32
         myArg = myArg + (myRiskFree - myDivYield + myVolatility * myVolatility / 2) * myMaturity
         myArg = (myArg / (myVolatility * Math.Sqrt(myMaturity)))
 
-        marginalPayoff = (1.0 / Math.Sqrt(2 * 3.141516)) * (Math.Exp(-0.5 * myArg * myArg))
+        marginalPayoff = (1.0 / Math.Sqrt(2 * Math.PI)) * (Math.Exp(-0.5 * myArg * myArg))
         ' Vega is per 1.00 change in volatility, not per percentage point.
         vega = marginalPayoff * Math.Exp(-myDivYield * myMaturity) * myUnderlyingPrice * Math.Sqrt(myMaturity)
 
         Return vega
     End Function
 
-    Public Function theta() As Single
+    Public Function theta() As Single Implements modValuation.IOptionAnalytics.theta
         Dim d2 As Single
         Dim t1 As Single
         Dim t2 As Single
@@ -343,7 +343,7 @@ Public ReadOnly Property typeCall() As Int32
         myArg = Math.Log(myUnderlyingPrice / myStrikePrice) + (myRiskFree - myDivYield + myVolatility * myVolatility / 2) * myMaturity
         myArg = (myArg / (myVolatility * Math.Sqrt(myMaturity)))
 
-        marginalPayoff = (1.0 / Math.Sqrt(2 * 3.141516)) * (Math.Exp(-0.5 * myArg * myArg))
+        marginalPayoff = (1.0 / Math.Sqrt(2 * Math.PI)) * (Math.Exp(-0.5 * myArg * myArg))
         d2 = myArg - myVolatility * Math.Sqrt(myMaturity)
 
         ' Theta is per year, since maturity is in years. t1 is the volatility term; t2 and t3 are
@@ -457,7 +457,7 @@ Public ReadOnly Property typeCall() As Int32
         Return minPossible
     End Function
 
-    Public Function impVolCalculator(ByVal nIterations As Int32, ByVal tolerance As Single) As Single
+    Public Function impVolCalculator(ByVal nIterations As Int32, ByVal tolerance As Single) As Single Implements modValuation.IOptionAnalytics.impVolCalculator
         Return impVol(nIterations, tolerance)
     End Function
 
@@ -530,11 +530,11 @@ Public ReadOnly Property typeCall() As Int32
         Return newVol
     End Function
 
-    Public Sub initialize(ByVal n As Int32)
+    Public Sub initialize(ByVal n As Int32) Implements modValuation.IOptionAnalytics.initialize
 
     End Sub
 
-    Public Sub calculateGreeks()
+    Public Sub calculateGreeks() Implements modValuation.IOptionAnalytics.calculateGreeks
 
     End Sub
 

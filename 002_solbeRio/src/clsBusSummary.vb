@@ -33,7 +33,7 @@ Public Class clsBusSummary
         setGrid("Retention Ratio", cSecurity.getRetentionRatio, grd, modvaluation.calcColor)
 
         setGrid("Analyzing ROE", "", grd, modvaluation.rawColor)
-        setGrid("Profit Margin", cSecurity.getPayables_Turnover, grd, modvaluation.calcColor)
+        setGrid("Profit Margin", cSecurity.getProfitMargin, grd, modvaluation.calcColor)
         setGrid("Asset Turnover", cSecurity.getAssetTurnover, grd, modvaluation.calcColor)
         setGrid("Financial Leverage", cSecurity.getFinLev, grd, modvaluation.calcColor)
 

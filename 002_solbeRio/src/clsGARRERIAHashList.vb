@@ -28,6 +28,9 @@ Public Class clsGARRERIAHashList
 			End If
 		End Get
 	End Property
+	Public Function hasKey(ByVal key As String) As Boolean
+		Return containsKey(key)
+	End Function
 	Public ReadOnly Property item(ByVal key As String) As Object
 		Get
 			Dim result As Object = MyBase.BaseGet(key)

@@ -285,10 +285,10 @@ Public Class clsCommonSize
         Dim rec As Single = cSecurity.getRawValue("Receivables")
         ' This residual makes the current-asset rows add up to Current Assets.
         setGridRatio("Other Current Assets", _
-          curAs - cash - inv - rec, scaleValue, grd, calcColor, 1.0)
+          curAs - cash - inv - rec, scaleValue, grd, calcColor, 100.0)
         setGridRatio("Current Assets", cSecurity.getRawValue("Current Assets"), scaleValue, grd, inputColor, 100.0)
         Dim totalAs As Single = cSecurity.getRawValue("Total Assets")
-        setGridRatio("Non Current Assets", totalAs - curAs, scaleValue, grd, calcColor, 1.0)
+        setGridRatio("Non Current Assets", totalAs - curAs, scaleValue, grd, calcColor, 100.0)
         setGridRatio("Total Assets", cSecurity.getRawValue("Total Assets"), scaleValue, grd, inputColor, 100.0)
 
         setGrid("Liabilities", "", grd, rawColor)
@@ -299,10 +299,10 @@ Public Class clsCommonSize
         ' The same residual approach makes the current-liability rows add up to Current
         ' Liabilities.
         setGridRatio("Other Current Liabilities", _
-                     curLi - cSecurity.getRawValue("Payables") - cSecurity.getRawValue("Short-term borrowings") - cSecurity.getRawValue("Long-term Debt due within 1-year"), scaleValue, grd, calcColor, 1.0)
+                     curLi - cSecurity.getRawValue("Payables") - cSecurity.getRawValue("Short-term borrowings") - cSecurity.getRawValue("Long-term Debt due within 1-year"), scaleValue, grd, calcColor, 100.0)
         setGridRatio("Current Liabilities", cSecurity.getRawValue("Current Liabilities"), scaleValue, grd, inputColor, 100.0)
         setGridRatio("Long-term Debt", cSecurity.getRawValue("Long-term Debt"), scaleValue, grd, inputColor, 100.0)
-        setGridRatio("Non Current Liabilities", cSecurity.getRawValue("Total Liabilities") - curLi, scaleValue, grd, calcColor, 1.0)
+        setGridRatio("Non Current Liabilities", cSecurity.getRawValue("Total Liabilities") - curLi, scaleValue, grd, calcColor, 100.0)
         setGridRatio("Total Liabilities", cSecurity.getRawValue("Total Liabilities"), scaleValue, grd, inputColor, 100.0)
 
         setGridRatio("Shareholders Equity", cSecurity.getRawValue("Shareholders Equity"), scaleValue, grd, inputColor, 100.0)

@@ -46,7 +46,7 @@ Public Class clsOpTrinomial
     '#End Trinomial
 
     Private myBaseDate As String = Now()
-    Public Property baseDate() As Date
+    Public Property baseDate() As Date Implements modValuation.IOptionAnalytics.baseDate
         Get
             Return myBaseDate
         End Get
@@ -148,7 +148,7 @@ Public Class clsOpTrinomial
             myUnderlyingPrice = Value
         End Set
     End Property
-    Public Property optionPrice() As Single
+    Public Property optionPrice() As Single Implements modValuation.IOptionAnalytics.optionPrice
         Get
             Return myOptionPrice
         End Get
@@ -172,7 +172,7 @@ Public Class clsOpTrinomial
     ''' in [0, 1] or after 1000 steps; from volatility 0.2 the upper bound starts at 2.0 and cannot
     ''' go below 1.9.
     ''' </summary>
-    Public Function impVolCalculator(ByVal nIterations As Integer, ByVal tolerance As Single) As Single
+    Public Function impVolCalculator(ByVal nIterations As Integer, ByVal tolerance As Single) As Single Implements modValuation.IOptionAnalytics.impVolCalculator
 
         '***********************************************************
         ' test
@@ -283,7 +283,7 @@ Public Class clsOpTrinomial
     ''' Recomputes lam, eu and the probabilities from the current volatility on each call, so a new
     ''' volatility needs no re-initialize.
     ''' </summary>
-    Public Function price() As Single
+    Public Function price() As Single Implements modValuation.IOptionAnalytics.price
 
 
         Dim s0 As Single
@@ -532,7 +532,7 @@ Public Class clsOpTrinomial
     ''' n steps give 2n + 1 terminal nodes; 100 steps give 201. This lam is only read by
     ''' impVolCalculator before price() replaces it.
     ''' </summary>
-    Public Sub initialize(ByVal n As Integer)
+    Public Sub initialize(ByVal n As Integer) Implements modValuation.IOptionAnalytics.initialize
 
         nSteps = n
         Nodes = n * 2 + 1

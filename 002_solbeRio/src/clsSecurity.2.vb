@@ -1454,7 +1454,7 @@ Public Class clsSecurity
             Case "EBITDA"
                 xEBITDA = getRawValue("EBIT")
                 xDA = getRawValue("Add Depreciation and Amortization")
-                Return xEBITDA - xDA
+                Return xEBITDA + xDA
             Case Else
                 If (myValues Is Nothing OrElse Not myValues.ContainsKey(strFieldName)) Then Return 0
                 intVal = myValues(strFieldName).rawValue
@@ -1586,7 +1586,7 @@ Public Class clsSecurity
             Case "EBITDA"
                 xEBITDA = getValue("EBIT")
                 xDA = getValue("Add Depreciation and Amortization")
-                Return xEBITDA - xDA
+                Return xEBITDA + xDA
         End Select
         Return Single.NaN
     End Function

@@ -195,8 +195,8 @@ Partial Public Class frmValuation
 
         Try
             Dim sb As clsSecurity = security(cmbSecurity.Text)
-            ' Nodes "34", "36", "37" and any path containing "2 Stage" use calculate2; every other
-            ' model uses calculate1.
+            ' Node "34" (Merton's model overrides only calculate1) uses calculate1; "36", "37" and
+            ' any path containing "2 Stage" use calculate2; every other model uses calculate1.
             If TreeView1.SelectedNode.Name = "34" Then
                 vModels(intModel).calculate1(sb, dgData)
             ElseIf TreeView1.SelectedNode.Name = "36" Then
@@ -482,7 +482,7 @@ Partial Public Class frmValuation
                 mouseRow = DataGridView1.HitTest(e.X, e.Y).RowIndex
                 Dim key As String = DataGridView1.Item(DataGridView1.HitTest(e.X, e.Y).ColumnIndex, DataGridView1.HitTest(e.X, e.Y).RowIndex).Value
                 If descriptions(key) = True Then
-                    ToolTip1.SetToolTip(DataGridView1, descriptions(key))
+                    ToolTip1.SetToolTip(DataGridView1, descriptions.item(key))
                 Else
                     ToolTip1.SetToolTip(DataGridView1, "")
                 End If

@@ -58,7 +58,7 @@ Partial Public Class frmValuation
                 exportDataGridViewToExcel("", "", myExportBase, myExcel, xlSheet, DataGridView1, True)
                 ' Releases the runtime wrapper for the new sheet so it does not keep a reference
                 ' into Excel.
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(xlSheet)
+                If System.Runtime.InteropServices.Marshal.IsComObject(xlSheet) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(xlSheet)
 
             Catch ex As Exception
                 ' This is the COM "call rejected" error. Excel returns it while a cell is being

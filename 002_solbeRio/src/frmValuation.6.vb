@@ -431,6 +431,8 @@ Partial Public Class frmValuation
         checkLoginStatus(Me)
         Dim fData As frmDataSelect = modValuation.fData
         fData.ShowDialog(Me)
+        ' Mono leaves the owner disabled when a dialog ends by hiding itself, as this one does.
+        Me.Enabled = True
         ' No choice was made but a dataset is already loaded, so nothing changes.
         If fData.dataSelected Is Nothing And Not security Is Nothing Then
         ElseIf fData.dataSelected Is Nothing Then

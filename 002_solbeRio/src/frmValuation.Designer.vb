@@ -1036,7 +1036,6 @@ Partial Class frmValuation
         '
         'UseIEProxyWhenDownloadingToolStripMenuItem
         '
-        Me.UseIEProxyWhenDownloadingToolStripMenuItem.CheckOnClick = True
         Me.UseIEProxyWhenDownloadingToolStripMenuItem.Name = "UseIEProxyWhenDownloadingToolStripMenuItem"
         Me.UseIEProxyWhenDownloadingToolStripMenuItem.Size = New System.Drawing.Size(246, 22)
         Me.UseIEProxyWhenDownloadingToolStripMenuItem.Text = "Use IE Proxy when Downloading"

@@ -74,8 +74,8 @@ Partial Public Class frmValuation
     ''' </summary>
     Dim mouseRow As Integer 'so we can know what row to copy to clipboard
     'the strictness flag  - so allow Auto parameter change when dataset opt calc etc
-    Dim boolGARRERIAData As Boolean = False, boolStopCalcAll As Boolean, boolMarketUpdateOnly As Boolean = False, boolExcelOverride As Boolean
-    Dim boolDownloadedDataset As Boolean = False, boolOpenedDataset As Boolean = False ' SWITCH: to see if we can force an update after downloading the dataset
+    Dim boolGARRERIAData As Boolean = False
+    Dim boolDownloadedDataset As Boolean = False ' SWITCH: to see if we can force an update after downloading the dataset
     'viewer handles its own "dispose" function
     Dim v1, v2, v3, v4 As frmViewer
     ''' <summary>

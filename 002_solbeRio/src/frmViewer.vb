@@ -111,7 +111,6 @@ Public Class frmViewer
             .RowsDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
             .RowsDefaultCellStyle.WrapMode = DataGridViewTriState.True
             .AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.DisplayedCells
-            .AutoResizeRowHeadersWidth(DataGridViewRowHeadersWidthSizeMode.AutoSizeToDisplayedHeaders)
             .AllowUserToResizeColumns = True
             .AllowUserToResizeRows = True
             .DefaultCellStyle.BackColor = Color.LightYellow
@@ -127,6 +126,7 @@ Public Class frmViewer
             .Columns.Add("c2", "")
             .Rows.Add(6)
             .Rows(0).Cells(0).Value = "The selected statement will appear here"
+            .AutoResizeRowHeadersWidth(DataGridViewRowHeadersWidthSizeMode.AutoSizeToDisplayedHeaders)
             .AutoResizeColumns()
         End With
         ' This flag is set before the index is read, so a later Load event does not repeat the

@@ -161,7 +161,7 @@ Public Class clsModelDiv1
         Return True
     End Function
 
-    Overridable Sub replaceParameter(ByVal cSecurity As clsSecurity, ByVal strField As String, ByVal clr As Color, ByVal grd As clsGrdData) Implements modValuation.IModelType.replaceParameter
+    Overridable Sub replaceParameter(ByVal cSecurity As clsSecurity, ByVal strField As String, ByVal clr As Color, ByVal grd As clsGrdData)
         ' Uses the entered value, not any imputed one.
         Dim fv As Single = cSecurity.getValue(strField)
         setGrid(strField, fv, grd, clr)

@@ -103,7 +103,7 @@ Module modVTIDX
         If vList.Count > 0 Then
             'Next, attempt to close all instances of Excel from utility 
             For Each f As frmViewer In vList
-                If f.secDisplayBook IsNot Nothing Then Marshal.ReleaseComObject(f.secDisplayBook)
+                If f.secDisplayBook IsNot Nothing AndAlso Marshal.IsComObject(f.secDisplayBook) Then Marshal.ReleaseComObject(f.secDisplayBook)
                 f.cExcel = Nothing
                 f.secDisplayBook = Nothing
 
@@ -334,7 +334,7 @@ Public Class clsGrdData
 
 End Class
 Public Class clsGrdRow
-    Public cells(2) As clsGrdCell
+    Public cells As New List(Of clsGrdCell)(New clsGrdCell(2) {})
     Dim clr As Drawing.Color
 
     Public Sub New()
