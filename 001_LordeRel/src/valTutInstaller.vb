@@ -237,7 +237,7 @@ Public Class valTutInstaller
     Private Sub btnRunTut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRunTut.Click
         Try
             If IO.File.Exists(strTempPath & "\" & IO.Path.GetFileName(exeName)) Then
-                Process.Start(strTempPath & "\" & IO.Path.GetFileName(exeName))
+                Process.Start((strTempPath & "\" & IO.Path.GetFileName(exeName)).Replace("\", IO.Path.DirectorySeparatorChar))
                 System.Threading.Thread.Sleep(3000)
                 If isRunning(exeName) Then
                     End
@@ -248,7 +248,7 @@ Public Class valTutInstaller
             End If
 
             If IO.File.Exists(strAppPath & "\" & IO.Path.GetFileName(exeName)) Then
-                Process.Start(strAppPath & "\" & IO.Path.GetFileName(exeName))
+                Process.Start((strAppPath & "\" & IO.Path.GetFileName(exeName)).Replace("\", IO.Path.DirectorySeparatorChar))
                 System.Threading.Thread.Sleep(3000)
                 If isRunning(exeName) Then
                     End
@@ -395,7 +395,7 @@ Public Class valTutInstaller
             If boolExeDownloaded Then
 
                 Try
-                    Process.Start(strTempPath & "\" & IO.Path.GetFileName(exeName))
+                    Process.Start((strTempPath & "\" & IO.Path.GetFileName(exeName)).Replace("\", IO.Path.DirectorySeparatorChar))
                     System.Threading.Thread.Sleep(3000)
                     If isRunning(exeName) Then
                         End

@@ -76,6 +76,8 @@ Public Class frmSubset
 
     Private Sub setDataTable()
         With dg
+            ' Unbound first: Mono leaves columns rebuilt on a bound grid empty.
+            .DataSource = Nothing
             .Columns.Clear()
             .Columns.Add("Stock Name", "Stock Name")
             ' Each DataPropertyName must match a clsSecurity property name. The column Names

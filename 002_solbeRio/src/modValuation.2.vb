@@ -222,19 +222,23 @@ Partial Public Module modValuation
     Public myExcel As Excel.Application
 
     ''' <summary>
-    ''' A sheet name for an export: the text without spaces, after the initials of the tree path
-    ''' above it, so that leaves such as "1 Stage" of different models get different sheets.
+    ''' A sheet name for an export, short enough for Excel: the initials of the path above the
+    ''' leaf, the path's own separator, then the leaf without spaces ("VMDMSM\1Stage" for the
+    ''' workspace's 1 Stage dividend model, "VMDMSM;1Stage" for a window titled by its path). So
+    ''' leaves such as "1 Stage" of different models, and the windows of one model, get different
+    ''' sheets.
     ''' </summary>
     Public Function excelSheetName(ByVal text As String, ByVal fullPath As String) As String
-        Dim parts() As String = fullPath.Split("\"c)
-        Dim prefix As String = ""
+        Dim separators() As Char = {"\"c, ";"c}
+        Dim parts() As String = fullPath.Split(separators)
+        If parts.Length = 1 Then Return text.Replace(" ", "")
+        Dim name As String = ""
         For i As Integer = 0 To parts.GetUpperBound(0) - 1
             For Each word As String In parts(i).Split(" "c)
-                If word <> "" Then prefix &= word.Substring(0, 1)
+                If word <> "" Then name &= word.Substring(0, 1)
             Next
         Next
-        If prefix <> "" Then prefix &= "_"
-        Return prefix & text.Replace(" ", "")
+        Return name & fullPath(fullPath.LastIndexOfAny(separators)) & text.Split(separators).Last.Replace(" ", "")
     End Function
 
     ''' <summary>

@@ -37,7 +37,7 @@ End Class
 ''' then the parse rules they rest on. Modal dialogs are answered by a timer inside their loop.
 ''' </summary>
 Public Class DataTests
-    Implements IClassFixture(Of StandInServer)
+    Implements IClassFixture(Of StandInServer), IDisposable
     Private Const flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
     Private ReadOnly temp As String = Path.Combine(Path.GetTempPath, "dataTests" & Guid.NewGuid.ToString("N")) & "/"
 
@@ -50,6 +50,10 @@ Public Class DataTests
         tickerRules = Nothing
         boolDemoVersion = True
         strAuthString = "Demo version"
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(temp, True)
     End Sub
 
     ''' <summary>Behind the demo check, as a signed-in user, with the session check just made.</summary>
@@ -121,23 +125,23 @@ Public Class DataTests
         Using f As New frmAuthenticate
             f.txtEmail.Text = "pat@firm.example"
             f.txtPwd.Text = "secret"
-            f.btnLogin.PerformClick()
+            click(f.btnLogin)
             Assert.Equal("Sign-in refused: no account is registered for pat@firm.example", f.lblStatus.Text)
             Assert.Equal("Demo version", strAuthString)
             Assert.True(boolDemoVersion)
 
             f.txtEmailForgot.Text = "pat@firm.example"
-            f.btnForgot.PerformClick()
+            click(f.btnForgot)
             Assert.Equal("No account is registered for pat@firm.example", f.lblStatus.Text)
 
             f.txtEmailCP.Text = "pat@firm.example"
             f.txtPwdCP.Text = "secret"
             f.txtNew1.Text = "new1"
             f.txtNew2.Text = "new2"
-            f.btnChangePwd.PerformClick()
+            click(f.btnChangePwd)
             Assert.Equal("Please type the same new password in both boxes", f.lblStatus.Text)
             f.txtNew2.Text = "new1"
-            f.btnChangePwd.PerformClick()
+            click(f.btnChangePwd)
             Assert.Equal("Password not changed: no account is registered for pat@firm.example", f.lblStatus.Text)
         End Using
     End Sub

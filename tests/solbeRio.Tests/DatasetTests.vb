@@ -1,35 +1,66 @@
+Imports System.IO
 Imports System.Reflection
+
+' The tests share the program's module state and its default forms, so they run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
 ''' The dataset jobs (subset, find, research links, problem spreadsheets) through the forms' own
-''' handlers, on a dataset read by the program's loader. Links, SIC descriptions and spreadsheets
-''' come from the stand-in server, as in the program.
+''' handlers, on a dataset read by the program's loader. Ticker rules, filing types, SIC
+''' descriptions and spreadsheets come from the stand-in server, as in the program.
 ''' </summary>
 Public Class DatasetTests
+    Implements IClassFixture(Of StandInServer)
     Private Shared ReadOnly forms As Global.solbeRio.My.MyProject.MyForms = Global.solbeRio.My.MyProject.Forms
 
-    Private Shared Sub click(ByVal item As ToolStripItem)
-        GetType(ToolStripItem).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(item, {EventArgs.Empty})
+    Public Sub New(ByVal server As StandInServer)
+        loadDataset()
     End Sub
 
-    ''' <summary>Runs show while a timer answers the first message box with the button named.</summary>
-    Friend Shared Sub answering(ByVal button As String, ByVal show As Action)
+    ''' <summary>Clicks a menu item, or a button of a window that isn't shown.</summary>
+    Friend Shared Sub click(ByVal item As Object)
+        item.GetType.GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {GetType(EventArgs)}, Nothing).Invoke(item, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Runs act while a timer hands the first modal dialog it opens to answer; True when one opened.</summary>
+    Friend Shared Function answering(ByVal act As Action, ByVal answer As Action(Of Form)) As Boolean
+        Dim before As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
+        Dim answered As Boolean = False
         Using tm As New Timer With {.Interval = 100}
             AddHandler tm.Tick, Sub()
-                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
-                                        Dim b As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(c) c.Text.Replace("&", "") = button)
-                                        If f.Modal AndAlso b IsNot Nothing Then tm.Stop() : b.PerformClick() : Exit Sub
-                                    Next
+                                    Dim f As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Modal AndAlso x.Visible AndAlso Not before.Contains(x))
+                                    If f Is Nothing OrElse answered Then Exit Sub
+                                    answered = True
+                                    answer(f)
                                 End Sub
             tm.Start()
-            show()
+            act()
         End Using
-    End Sub
+        Return answered
+    End Function
+
+    Private Shared Function controls(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(controls(x)))
+    End Function
+
+    Friend Shared Function press(ByVal text As String) As Action(Of Form)
+        Return Sub(f) controls(f).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = text).PerformClick()
+    End Function
+
+    Private Shared Function fileName(ByVal name As String, ByVal button As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim label As Control = controls(f).First(Function(c) c.Text = "File name:")
+                   controls(f).OfType(Of ComboBox).OrderBy(Function(c) Math.Abs(c.Top - label.Top)).First.Text = name
+                   press(button)(f)
+               End Sub
+    End Function
 
     ''' <summary>Three stocks read as the loader reads a dataset; Alpha's sector line lists its own denominators.</summary>
     Friend Shared Sub loadDataset()
+        initializeCommonVariables()
         strGARRERIAPath = "http://www.primaryhost.example/"
         stV = "public/modules/valuationTutor/"
+        boolDemoVersion = True
         setTickerRules()
         security = New Dictionary(Of String, clsSecurity)
         Dim loader As New clsProcessDataContents With {.contents = String.Join(Environment.NewLine, {
@@ -47,9 +78,12 @@ Public Class DatasetTests
         Return String.Join(",", dg.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(column).Value)))
     End Function
 
+    Private Shared Function items(ByVal cmb As ComboBox) As String()
+        Return cmb.Items.Cast(Of Object).Select(Function(i) i.ToString).ToArray
+    End Function
+
     <Fact>
     Public Sub SubsetByGroupsAndTickersLeavesOnlyTheSubsetInTheWorkspace()
-        loadDataset()
         Assert.True(security("Alpha Corp").getDenominatorList.ContainsKey("Default"))
         Dim f As frmSubset = forms.frmSubset
         f.Show()
@@ -69,7 +103,7 @@ Public Class DatasetTests
         f.cmbSIC.SelectedItem = "Index B"
         Assert.Equal("Beta Inc,Alpine Foods", shown(f.dg, "Stock Name"))
         f.cmbSubset.SelectedItem = "View By Industry"
-        Assert.Equal({"Grocery Stores", "Semiconductors", "Software"}, f.cmbSIC.Items.Cast(Of String).ToArray)
+        Assert.Equal({"Grocery Stores", "Semiconductors", "Software"}, items(f.cmbSIC))
 
         f.txtTickers.Text = "alp, ZZZ"
         f.btnAcceptTickers.PerformClick()
@@ -77,12 +111,104 @@ Public Class DatasetTests
         f.txtTickers.Text = "alp," & Environment.NewLine & "ALF"
         f.btnAcceptTickers.PerformClick()
         Assert.False(f.Visible)
-        Assert.Equal({"Alpha Corp", "Alpine Foods"}, forms.frmValuation.cmbSecurity.Items.Cast(Of String).ToArray)
+        Assert.Equal({"Alpha Corp", "Alpine Foods"}, items(forms.frmValuation.cmbSecurity))
 
         click(f.SICCodesToolStripMenuItem)
         Dim list As frmSupport = Application.OpenForms.OfType(Of frmSupport).First(Function(w) w.Text = "SIC Code Descriptions")
         Assert.Equal(SICDescriptions.Count, list.DataGrid1.Rows.Count)
         Assert.Contains(list.DataGrid1.Rows.Cast(Of DataGridViewRow), Function(r) CStr(r.Cells(0).Value) = "7372" AndAlso CStr(r.Cells(1).Value) = "Prepackaged Software")
         list.Close()
+    End Sub
+
+    <Fact>
+    Public Sub FindByNameAndTickerFirstAndNext()
+        Dim v As frmValuation = forms.frmValuation
+        v.acceptSelections()
+        Dim f As frmFind = forms.frmFind
+        f.Show()
+        f.RadioButton1.Checked = True
+        f.txtStockName.Text = "al"
+        f.btnFindFirst.PerformClick()
+        Assert.Equal("Alpha Corp", v.cmbSecurity.Text)
+        f.btnFindNext.PerformClick()
+        Assert.Equal("Found : Alpine Foods", f.lblStatus.Text)
+        Assert.Equal("Alpine Foods", v.cmbSecurity.Text)
+        f.RadioButton2.Checked = True
+        f.txtStockName.Text = "bE"
+        f.btnFindFirst.PerformClick()
+        Assert.Equal("Beta Inc", v.cmbSecurity.Text)
+        f.txtStockName.Text = "zz"
+        f.btnFindFirst.PerformClick()
+        Assert.Equal("Ticker not found", f.lblStatus.Text)
+        f.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub AnotherTickerWindowAddsOverridesSavesAndDeletesTickersInEveryWindow()
+        contentFilingType = ""
+        myTickers = Nothing
+        myInfoWindows = Nothing
+        Dim v As New frmValuation
+        Assert.True(answering(Sub() click(v.btnNew), press("OK")))
+        Assert.Null(myInfoWindows)
+        boolDemoVersion = False
+        strAuthString = cLoggedIn & " as pat@firm.example"
+
+        click(v.btnNew)
+        Dim w As frmSupportLinks = myInfoWindows(0)
+        Assert.Equal({"Filing Type", "10-K", "20-F"}, items(w.cmbFilingType))
+        Assert.Equal({"Yahoo Ticker", "CIK Ticker"}, items(w.cmbTickerTypes))
+        w.cmbTicker.Text = "ACME"
+        w.cmbFilingType.SelectedItem = "10-K"
+        w.btnOK.PerformClick()
+        Assert.Equal({"SEC Filings", "Market Data"}, w.tvSupport.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+        Assert.Equal("http://www.sec.gov/cgi-bin/browse-edgar?action=getcompany&CIK=ACME&type=10-K", w.tvSupport.Nodes(0).Nodes(0).Tag)
+
+        w.btnAdvanced.PerformClick()
+        w.cmbTickerTypes.SelectedItem = "CIK Ticker"
+        w.txtTicker.Text = "0001234567"
+        w.btnOK1.PerformClick()
+        w.btnTickerOK.PerformClick()
+        Assert.Equal("http://www.sec.gov/cgi-bin/browse-edgar?action=getcompany&CIK=0001234567&type=10-K", w.tvSupport.Nodes(0).Nodes(0).Tag)
+        Assert.Equal("http://finance.yahoo.com/q?s=ACME", w.tvSupport.Nodes(1).Nodes(0).Tag)
+
+        w.cmbTicker.Text = "GLOBEX"
+        w.cmbFilingType.SelectedItem = "20-F"
+        w.btnOK.PerformClick()
+        w.cmbTicker.SelectedItem = "ACME"
+        Assert.Equal("10-K", w.cmbFilingType.Text)
+        w.btnNew.PerformClick()
+        Assert.Equal({"ACME", "GLOBEX"}, items(myInfoWindows(1).cmbTicker))
+
+        Dim saved As String = Path.Combine(Path.GetTempPath, "tickers" & Guid.NewGuid.ToString("N") & ".txt")
+        Assert.True(answering(Sub() click(w.SaveListOfTickersToolStripMenuItem), fileName(saved, "Save")))
+        myTickers = Nothing
+        Assert.True(answering(Sub() click(w.OpenSavedListOfTickersToolStripMenuItem), fileName(saved, "Open")))
+        File.Delete(saved)
+        Assert.Equal({"ACME", "GLOBEX"}, myTickers.Keys)
+        Assert.Equal("0001234567", myTickers("ACME").getTicker("CIK Ticker"))
+        Assert.Equal("20-F", myTickers("GLOBEX").filingType)
+
+        w.cmbTicker.Text = "GLOBEX"
+        Assert.True(answering(Sub() click(w.DeleteTickerToolStripMenuItem), press("Yes")))
+        Assert.Equal({"ACME"}, items(myInfoWindows(1).cmbTicker))
+        For Each win As frmSupportLinks In myInfoWindows
+            win.Close()
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ProblemSpreadsheetsListTheServersFilesAndOpenOneInExcel()
+        myExcel = Nothing
+        Dim v As New frmValuation
+        Assert.True(addXLS(v.tsCMBXLS))
+        Assert.Equal({"Select a spreadsheet", "RatioAnalysisProblems.xls", "DividendModelProblems.xls"}, v.tsCMBXLS.Items.Cast(Of Object).Select(Function(i) i.ToString))
+        v.tsCMBXLS.SelectedIndex = 2
+        Assert.Equal("Spreadsheet downloaded", v.lblStatus.Text)
+        Assert.Equal("DividendModelProblems.xls", myExcel.Workbooks(1).Name)
+        v.tsCMBXLS.Items.Add(New comboBoxItems With {.strItem = "Missing.xls", .strLabel = "Missing.xls"})
+        v.tsCMBXLS.SelectedIndex = 3
+        Assert.Equal("Error in spreadsheet download", v.lblStatus.Text)
+        Assert.Equal(1, myExcel.Workbooks.Count)
     End Sub
 End Class

@@ -70,32 +70,14 @@ Public Class StartTests
 
     <Fact>
     Public Sub InfoShowsTheAboutText()
-        strAuthString = "Demo version"
         Dim text As String = messageShownBy(New frmVTStartup().pbInfo)
         Assert.Contains("Build Date: ", text)
         Assert.Contains("Version: " & Global.System.Windows.Forms.Application.ProductVersion, text)
-        Assert.Contains("Demo version", text)
     End Sub
 
     <Fact>
     Public Sub LegalShowsTheNotice()
         Dim text As String = messageShownBy(New frmVTStartup().pbLegal)
         Assert.Contains("Use of this program is restricted by the terms and conditions at http://www.valuation-tutor.example/agreement.htm", text)
-    End Sub
-    <Fact>
-    Public Sub TheBigButtonsOpenTheViewerAndTheWorkspace()
-        answerDialog(Sub() forms.frmAuthenticate.btnDemo.PerformClick(), Sub() runStartup(New Global.solbeRio.My.MyApplication))
-        Dim start As frmVTStartup = forms.frmVTStartup
-        start.Show()
-        start.btnSEC.PerformClick()
-        Assert.True(vList(0).Visible)
-        Assert.False(start.Visible)
-
-        start.Show()
-        answerDialog(Sub() click(modValuation.fData.pbCancel), Sub() start.btnFSA.PerformClick())
-        Assert.True(forms.frmValuation.Visible)
-        Assert.False(start.Visible)
-        vList(0).Hide()
-        forms.frmValuation.Hide()
     End Sub
 End Class

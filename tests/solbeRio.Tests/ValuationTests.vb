@@ -21,7 +21,6 @@ Public Class ValuationTests
     ''' <summary>The workspace as frmValuation_Load leaves it, with the stocks loaded.</summary>
     Private Shared Function workspace(ByVal ParamArray stocks() As clsSecurity) As frmValuation
         Dim f As New frmValuation
-        boolDemoVersion = True
         initialize()
         addDescriptions()
         GetType(frmValuation).GetField("dgData", flags).SetValue(f, New clsGrdData With {.dg = f.DataGridView1})
@@ -99,9 +98,9 @@ Public Class ValuationTests
     Public Sub SteadyStateStartsStage2FromEarnings()
         Dim f As frmValuation = workspace(stock("ABC", dividendStock))
         calculate(f, cmFCF_INC_NoTDR2_SS, "1", "1")
-        Dim plain As Single = twoStage(security("ABC").getImputedValue("Annual Dividend"), 0.1, 0.12, 3, 0.04, 0.09, 0)
-        Assert.NotEqual(plain, CSng(cell(f.DataGridView1, "Calculated Value")), 2)
-        Assert.Equal(twoStage(security("ABC").getImputedValue("Annual Dividend"), 0.1, 0.12, 3, 0.04, 0.09, 3), CSng(cell(f.DataGridView1, "Calculated Value")), 2)
+        ' FCFE 3 + 2.8 - 1 - 1 + 1 = 4.8 for three years at 10%, then stage 2 from earnings 3:
+        ' 4.8 x (1.1/1.12 + 1.1^2/1.12^2 + 1.1^3/1.12^3) + 3 x 1.1^3 x 1.04 / 0.05 / 1.12^3 = 73.008
+        Assert.Equal(73.008, CDbl(cell(f.DataGridView1, "Calculated Value")), 2)
     End Sub
 
     <Fact>
@@ -207,16 +206,21 @@ Public Class ValuationTests
 
     <Fact>
     Public Sub OptionModelsUseBlackScholes()
-        ' Merton: equity is a call on assets 100 (vol 0.25) struck at debt 80, 5 years, rf 0.03.
-        Dim f As frmValuation = workspace(stock("ABC", "Total Assets=100", "Asset Volatility=0.25", "Face Value of Debt=80", "Debt Maturity=5", "Risk Free Interest Rate=0.03", "Market Price=35"))
+        ' Merton: equity is a call on assets 100 (vol 0.25) struck at debt 80, 5 years, rf 0.03:
+        ' 37.993, with N(d1) = 0.8282 giving equity volatility 0.25 x 0.8282 x 100 / 35.
+        Dim f As frmValuation = workspace(stock("ABC", "Total Assets=100", "Asset Volatility=0.25", "Face Value of Debt=80", "Debt Maturity=5", _
+            "Risk Free Interest Rate=0.03", "Market Price=35", "Equity Volatility=0.5"))
         calculate(f, cmOption)
-        Dim value As Double = CDbl(cell(f.DataGridView1, "Calculated Value"))
-        Assert.Equal(BSOP(100, 0.25, 0, 0.03, 80, 5, 0), value, 3)
-        ' put-call parity: C - P = S - K e^(-rT)
-        Assert.Equal(100 - 80 * Math.Exp(-0.15), value - BSOP(100, 0.25, 0, 0.03, 80, 5, 1), 2)
+        Assert.Equal(37.993, CDbl(cell(f.DataGridView1, "Calculated Value")), 2)
+        Assert.Equal(0.5916, CDbl(cell(f.DataGridView1, "Implied Volatility of Equity")), 3)
         ' The advanced model finds the asset volatility that gives back the equity volatility.
         calculate(f, cmOption2)
-        Assert.Equal(CDbl(cell(f.DataGridView1, "Implied Volatility of Equity")), security("ABC").getValue("Equity Volatility"), 3)
+        Assert.Equal(0.5, CDbl(cell(f.DataGridView1, "Implied Volatility of Equity")), 3)
+        ' MCPM prices a put on 40 struck at 40 x 1.0298^5, 35% volatility, 5 years: 10.7286.
+        security("ABC").setField1("ABC=Market Price=40".Split("="c))
+        calculate(f, cmMCPM)
+        Assert.Equal(10.7286, CDbl(cell(f.DataGridView1, "Put Value")), 2)
+        Assert.Equal(0.11687, CDbl(cell(f.DataGridView1, "MCPM Discount Rate")), 4)
     End Sub
 
     <Fact>

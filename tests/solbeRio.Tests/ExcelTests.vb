@@ -1,0 +1,136 @@
+Imports System.Reflection
+Imports Excel = Microsoft.Office.Interop.Excel
+
+''' <summary>
+''' The export jobs behind the demo check, through each window's own export handler; the cells
+''' are read back from the Excel stand-in's workbook.
+''' </summary>
+Public Class ExcelTests
+    Implements IClassFixture(Of StandInServer)
+    Private Const flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+
+    Public Sub New(ByVal server As StandInServer)
+        DatasetTests.loadDataset()
+        boolDemoVersion = False
+        strAuthString = cLoggedIn & " as pat@firm.example"
+        myExcel = Nothing
+    End Sub
+
+    ''' <summary>The workspace with the one-stage dividend model calculated for the first stock.</summary>
+    Private Shared Function calculated() As frmValuation
+        Dim v As New frmValuation
+        initialize()
+        addDescriptions()
+        GetType(frmValuation).GetField("dgData", flags).SetValue(v, New clsGrdData With {.dg = v.DataGridView1})
+        GetType(frmValuation).GetMethod("addVTModels", flags).Invoke(v, Nothing)
+        v.acceptSelections()
+        v.TreeView1.SelectedNode = v.TreeView1.Nodes.Find(cmDiv1, True)(0)
+        v.tvDisc1.SelectedNode = v.tvDisc1.Nodes(0).Nodes("1")
+        DatasetTests.click(v.cmdCalculate)
+        Return v
+    End Function
+
+    Private Shared Function sheet(ByVal name As String) As Excel.Worksheet
+        Return myExcel.Workbooks(1).Worksheets.Cast(Of Excel.Worksheet).Single(Function(s) s.Name = name)
+    End Function
+
+    ''' <summary>The sheet's cells from A1 to the given corner, row by row, "|" between cells.</summary>
+    Private Shared Function cells(ByVal ws As Excel.Worksheet, ByVal corner As String) As String
+        Dim m(,) As Object = ws.Range("A1:" & corner).Value
+        Return String.Join("|", m.Cast(Of Object).Select(Function(c) CStr(c)))
+    End Function
+
+    Private Shared Function asOf() As String
+        Return "As of " & Now.ToShortDateString
+    End Function
+
+    <Fact>
+    Public Sub ValuationGridExportAddsTheModelsSheetAndAsksBeforeOverwriting()
+        Dim v As frmValuation = calculated()
+        Dim dg As DataGridView = v.DataGridView1
+        Dim r As Integer = dg.Rows.Cast(Of DataGridViewRow).First(Function(x) CStr(x.Cells(0).Value) = "Calculated Value").Index
+        Dim value As String = "B" & r + 2
+        Assert.False(DatasetTests.answering(Sub() DatasetTests.click(v.btnExportExcel), DatasetTests.press("OK")))
+        Dim ws As Excel.Worksheet = sheet("VMDMSM_1Stage")
+        Assert.Equal(asOf(), ws.Range("A1").Value)
+        Assert.Equal({"Calculated Value", dg(1, r).Value}, {ws.Range("A" & r + 2).Value, ws.Range(value).Value})
+
+        ws.Range(value).Value = "edited"
+        Assert.True(DatasetTests.answering(Sub() DatasetTests.click(v.btnExportExcel), DatasetTests.press("No")))
+        Assert.Equal("edited", ws.Range(value).Value)
+        Assert.True(DatasetTests.answering(Sub() DatasetTests.click(v.btnExportExcel), DatasetTests.press("Yes")))
+        Assert.Equal(dg(1, r).Value, ws.Range(value).Value)
+        Assert.Equal(2, myExcel.Workbooks(1).Worksheets.Count)
+    End Sub
+
+    <Fact>
+    Public Sub GridWindowExportsItsTableAndComparisonToTheirOwnSheets()
+        Dim v As frmValuation = calculated()
+        v.recalcAll(True)
+        Dim g As frmSecurity = Global.solbeRio.My.MyProject.Forms.frmSecurity
+        DatasetTests.click(g.ExportToExcelToolStripMenuItem)
+        Assert.Equal(g.Text & " " & asOf() & "|Sector|Industry|SIC Code|Alpha Corp|Technology|Software|7372",
+                     cells(sheet("VMDMSM;1Stage_Table"), "D2"))
+
+        g.TabControl1.SelectedTab = g.tbComparisons
+        g.cmbCompare.SelectedItem = "Calculated Value"
+        g.cmbCompareBy.SelectedItem = "Industry"
+        g.btnCompare.PerformClick()
+        DatasetTests.click(g.ExportToExcelToolStripMenuItem)
+        Assert.Equal(g.Text & " " & asOf() & "|Industry|Calculated Value|Alpha Corp|Software|" & CStr(g.dgCompare(2, 0).Value),
+                     cells(sheet("VMDMSM;1Stage_Comp"), "C2"))
+        g.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub DetailsWindowExportsItsWorking()
+        calculated()
+        DatasetTests.click(fDetails.ExportToExcelToolStripMenuItem)
+        Assert.Equal(fDetails.Text & " " & asOf() & "||||Current Dividend (D0)|" & CStr(fDetails.DataGrid1(1, 1).Value),
+                     cells(sheet("VMDMSM;1Stage"), "B3"))
+        fDetails.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub ViewerStatementExportsWithoutTheColumnLetters()
+        Dim viewer As New frmViewer
+        Try
+            viewer.Show()
+            viewer.btnViewExcel.PerformClick()
+            Dim ws As Excel.Worksheet = sheet(New clsGARRERIAExcel().convertSheetName(viewer.dg.Tag))
+            Assert.Equal(viewer.cmbDate1.Text & " " & viewer.cmbName1.Text & " " & asOf() & "||" & CStr(viewer.dg(0, 0).Value) & "|" & CStr(viewer.dg(1, 0).Value),
+                         cells(ws, "B2"))
+        Finally
+            viewer.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub HistoricalDataExportsTheSeries()
+        Dim h As New frmUSHistory
+        Try
+            h.Show()
+            h.cmbDataType.SelectedItem = h.cmbDataType.Items.Cast(Of comboBoxItems).First(Function(c) c.strItem = "Historical Corporate Bond Yields")
+            h.cmbDataItems.SelectedItem = "AAA Yield"
+            h.cmdPlotData.PerformClick()
+            DatasetTests.click(h.EToolStripMenuItem)
+            Assert.Equal(asOf() & "|AAA Yield|" & CStr(h.dg1(0, 0).Value) & "|" & CStr(h.dg1(1, 0).Value),
+                         cells(sheet(New clsGARRERIAExcel().convertSheetName(h.dg1.Tag)), "B2"))
+        Finally
+            h.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ExitAfterAnExportClosesExcelWithoutAnError()
+        Dim viewer As New frmViewer
+        viewer.secDisplayBook = New Excel.Application().Workbooks.Add()
+        vList = New List(Of frmViewer) From {viewer}
+        myExcel = New Excel.ApplicationClass
+        myExcel.Workbooks.Add()
+        cleanExcelInstances()
+        Assert.Null(myExcel)
+        Assert.Null(viewer.secDisplayBook)
+        viewer.Dispose()
+    End Sub
+End Class
