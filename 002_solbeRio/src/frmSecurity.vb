@@ -367,7 +367,7 @@ Public Class frmSecurity
             If IsNumeric(dg1.Item(dg1Col, i).Value) Then
                 ' Only values strictly outside the cut-offs are marked "out". Compare and the
                 ' plots read these cell tags right after calling this method for the same column.
-                If dg1.Item(dg1Col, i).Value < lower Or dg1.Item(dg1Col, i).Value > upper Then
+                If CSng(dg1.Item(dg1Col, i).Value) < lower Or CSng(dg1.Item(dg1Col, i).Value) > upper Then
                     dg1.Item(dg1Col, i).Tag = "out"
                 End If
             End If

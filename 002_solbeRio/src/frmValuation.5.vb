@@ -126,7 +126,7 @@ Partial Public Class frmValuation
             tvDisc1.Font = New Font(tvDisc1.Font, FontStyle.Bold)
             tvDisc2.Font = New Font(tvDisc2.Font, FontStyle.Bold)
             tvSupport.Font = New Font(tvSupport.Font, FontStyle.Bold)
-            DataGridView1.Font = New Font(DataGridView1.Font, FontStyle.Bold)
+            DataGridView1.DefaultCellStyle.Font = New Font(DataGridView1.DefaultCellStyle.Font, FontStyle.Bold)
             With DataGridView1.AlternatingRowsDefaultCellStyle
                 .Font = New Font(.Font, FontStyle.Bold)
             End With
@@ -135,7 +135,7 @@ Partial Public Class frmValuation
             tvDisc1.Font = New Font(tvDisc1.Font, FontStyle.Regular)
             tvDisc2.Font = New Font(tvDisc2.Font, FontStyle.Regular)
             tvSupport.Font = New Font(tvSupport.Font, FontStyle.Regular)
-            DataGridView1.Font = New Font(DataGridView1.Font, FontStyle.Regular)
+            DataGridView1.DefaultCellStyle.Font = New Font(DataGridView1.DefaultCellStyle.Font, FontStyle.Regular)
             With DataGridView1.AlternatingRowsDefaultCellStyle
                 .Font = New Font(.Font, FontStyle.Regular)
             End With

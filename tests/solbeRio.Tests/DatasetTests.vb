@@ -152,7 +152,9 @@ Public Class DatasetTests
         Assert.True(answering(Sub() click(v.btnNew), press("OK")))
         Assert.Null(myInfoWindows)
         boolDemoVersion = False
-        strAuthString = cLoggedIn & " as pat@firm.example"
+        emailAdd = "pat@firm.example"
+        strAuthString = cLoggedIn & " as " & emailAdd
+        timeLastChecked = Now
 
         click(v.btnNew)
         Dim w As frmSupportLinks = myInfoWindows(0)
@@ -195,6 +197,16 @@ Public Class DatasetTests
         For Each win As frmSupportLinks In myInfoWindows
             win.Close()
         Next
+    End Sub
+
+    <Fact>
+    Public Sub IEProxyOptionSwitchesDownloadsToTheSystemProxyAndBack()
+        appStartupPath = Path.GetTempPath
+        Dim item As ToolStripMenuItem = New frmValuation().UseIEProxyWhenDownloadingToolStripMenuItem
+        click(item)
+        Assert.Equal({True, True, True}, {item.Checked, MySettings.IEProxy, myWebProxy IsNot Nothing AndAlso myProxy Is Nothing})
+        click(item)
+        Assert.Equal({False, False, True}, {item.Checked, MySettings.IEProxy, myWebProxy Is Nothing AndAlso myProxy IsNot Nothing})
     End Sub
 
     <Fact>

@@ -12,7 +12,9 @@ Public Class ExcelTests
     Public Sub New(ByVal server As StandInServer)
         DatasetTests.loadDataset()
         boolDemoVersion = False
-        strAuthString = cLoggedIn & " as pat@firm.example"
+        emailAdd = "pat@firm.example"
+        strAuthString = cLoggedIn & " as " & emailAdd
+        timeLastChecked = Now
         myExcel = Nothing
     End Sub
 
@@ -26,6 +28,7 @@ Public Class ExcelTests
         v.acceptSelections()
         v.TreeView1.SelectedNode = v.TreeView1.Nodes.Find(cmDiv1, True)(0)
         v.tvDisc1.SelectedNode = v.tvDisc1.Nodes(0).Nodes("1")
+        GetType(frmValuation).GetMethod("showSelections", flags).Invoke(v, Nothing)
         DatasetTests.click(v.cmdCalculate)
         Return v
     End Function

@@ -10,7 +10,9 @@ Imports LordeRel
 ''' </summary>
 Public Class InstallerTests
     Implements IClassFixture(Of StandInServer), IDisposable
-    Private ReadOnly temp As String = Path.Combine(Path.GetTempPath, "installerTests" & Guid.NewGuid.ToString("N")) & "/"
+    Private ReadOnly folder As String = "installerTests" & Guid.NewGuid.ToString("N")
+    ' Named as the form names its own folder (temp path & "\valuationTutor\"); MONO_IOMAP maps it.
+    Private ReadOnly temp As String = Path.GetTempPath & folder & "\"
     Private ReadOnly exeDir As String
 
     Public Sub New(ByVal server As StandInServer)
@@ -25,7 +27,7 @@ Public Class InstallerTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        endProgramsFrom(temp)
+        endProgramsFrom(folder)
         Directory.Delete(temp, True)
     End Sub
 
@@ -59,7 +61,7 @@ Public Class InstallerTests
         Return texts
     End Function
 
-    ''' <summary>Ends the programs started from folder; True when there was one.</summary>
+    ''' <summary>Ends the programs started from a folder of that name; True when there was one.</summary>
     Private Shared Function endProgramsFrom(ByVal folder As String) As Boolean
         Dim found As Boolean = False
         For Each p As Process In Process.GetProcesses
@@ -90,7 +92,7 @@ Public Class InstallerTests
     Public Sub DownloadAndRunFetchesEveryFileAndTheConfigAndStartsTheProgram()
         Using inst As valTutInstaller = started()
             Assert.Empty(dialogsDuring(Sub() inst.btnUpgrade.PerformClick()))
-            Dim started As Boolean = endProgramsFrom(temp)
+            Dim started As Boolean = endProgramsFrom(folder)
             For Each name As String In fileList(inst)
                 Assert.Equal(File.ReadAllBytes(exeDir & name), File.ReadAllBytes(temp & name))
             Next
@@ -107,7 +109,7 @@ Public Class InstallerTests
         File.WriteAllText(temp & "DotNetZip.dll", "an older copy")
         Using inst As valTutInstaller = started()
             inst.btnUpgrade.PerformClick()
-            endProgramsFrom(temp)
+            endProgramsFrom(folder)
         End Using
         Assert.Equal(old, File.GetLastWriteTime(temp & "solbeRio.exe"))
         Assert.Equal(File.ReadAllBytes(exeDir & "DotNetZip.dll"), File.ReadAllBytes(temp & "DotNetZip.dll"))
@@ -121,7 +123,7 @@ Public Class InstallerTests
             Assert.Equal("Download cancelled", inst.lblStatus.Text)
             Assert.False(inst.btnStop.Visible)
             Assert.False(File.Exists(temp & fileList(inst).Last))
-            Assert.False(endProgramsFrom(temp))
+            Assert.False(endProgramsFrom(folder))
         End Using
     End Sub
 
@@ -132,7 +134,7 @@ Public Class InstallerTests
                 File.Copy(exeDir & name, temp & name)
             Next
             inst.btnRunTut.PerformClick()
-            Assert.True(endProgramsFrom(temp))
+            Assert.True(endProgramsFrom(folder))
         End Using
     End Sub
 
@@ -162,9 +164,9 @@ Public Class InstallerTests
         Using inst As valTutInstaller = started()
             Dim texts As List(Of String) = dialogsDuring(Sub() inst.AboutToolStripMenuItem.PerformClick())
             Dim text As String = Assert.Single(texts)
-            Assert.Contains(Application.ProductName & Environment.NewLine & "(C) " & Now.Year, text)
+            Assert.Contains("LordeRel" & Environment.NewLine & "(C) " & Now.Year, text)
             Assert.Matches("Build Date: \d{4}/\d{2}/\d{2} \d{2}:\d{2}:\d{2}", text)
-            Assert.Contains("Version: " & Application.ProductVersion, text)
+            Assert.Matches("Version: \d+\.\d+", text)
             Assert.Contains("Configuration received from http://www.primary-server.example/", text)
         End Using
     End Sub

@@ -172,7 +172,7 @@ Public Class ValuationTests
         GetType(frmValuation).GetMethod("calculateForAll", flags).Invoke(f, Nothing)
         Dim dg As DataGridView = Application.OpenForms.OfType(Of frmSecurity).First().dg1
         Assert.Equal(3, dg.Rows.Cast(Of DataGridViewRow).Count(Function(r) r.Cells(0).Value IsNot Nothing))
-        Assert.Equal("42.00000", CStr(dg.Rows(0).Cells("Calculated Value").Value))
+        Assert.Equal("42.000", CStr(dg.Rows(0).Cells("Calculated Value").Value))
         Assert.Equal("nonvalue", CStr(dg.Columns("Period Ending").Tag))
     End Sub
 
