@@ -36,6 +36,7 @@ Public Class frmDataEdit
 
         'setup denominators
         dList = cSec.getDenominatorList
+        RemoveHandler tsCmbDenom.SelectedIndexChanged, AddressOf cbox_selected_index_changed
 
         'clear
         Dim dname As String
@@ -350,13 +351,11 @@ Public Class frmDataEdit
             sFld = dgFSA.Item(cField, i).Value
             If cSec.hasRawValue(sFld) Then
                 ' set the denomiantor value
-                Dim iDen As Integer
                 Dim sDenName As String
                 If dList.ContainsKey(dgFSA.Item(cDen, i).Value.ToString) Then
                     sDenName = dgFSA.Item(cDen, i).Value.ToString
                 Else
-                    iDen = dgFSA.Item(cDen, i).Value
-                    sDenName = cmbDenom.Items(iDen).ToString
+                    sDenName = cSec.getDefDenomName(sFld)
                 End If
 
                 dgFSA.Item(cDValue, i).Value = cSec.getDenominatorValue(sDenName).ToString("N4", serverCultureInfo)
@@ -378,6 +377,7 @@ Public Class frmDataEdit
             End If
             cSec.setDenominatorValue(cmbDenom.Text, tempnum)
             resetDenominators()
+            recalcPerShare()
         Else
             myMsgBox("The entry must be a positive number")
         End If
@@ -476,6 +476,9 @@ Public Class frmDataEdit
                         ' Every row whose field matches receives the pasted text as it stands.
                         If .Item(cField, col).Value = cols(0) Then
                             .Item(cCValue, col).Value = cols(1)
+                            If IsNumeric(cols(1)) Then cSec(cols(0)) = CSng(cols(1))
+                            cSec.recalcPerShareValue(cols(0))
+                            .Item(cCPSValue, col).Value = cSec.getValue(cols(0)).ToString("N4", serverCultureInfo)
                         End If
                     Next
                 End With
@@ -588,7 +591,7 @@ Public Class frmDataEdit
             ' set the per share value
             dgFSA.Item(cCPSValue, i).Value = cSec.getValue(sfld).ToString("N4", serverCultureInfo)
             ' set the denomiantor value
-            dgFSA.Item(cDValue, i).Value = cSec.getDenominatorValue(cmbDenom.Text).ToString("N4", serverCultureInfo)
+            dgFSA.Item(cDValue, i).Value = cSec.getDefDenomValue(sfld).ToString("N4", serverCultureInfo)
             writeDenom(i, cSec.getDefDenomName(sfld))
 
         Next
@@ -600,6 +603,7 @@ Public Class frmDataEdit
         ' Adds a denominator with this fixed name and value 1. Its value can then be changed on
         ' the Denominators tab.
         cSec.addDenominator("My Number of Shares", 1)
+        setupDenominators()
     End Sub
 
     Private Sub AutofitColumnsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AutofitColumnsToolStripMenuItem.Click

@@ -431,8 +431,11 @@ Partial Public Class frmValuation
         checkLoginStatus(Me)
         Dim fData As frmDataSelect = modValuation.fData
         fData.ShowDialog(Me)
-        ' Mono leaves the owner disabled when a dialog ends by hiding itself, as this one does.
-        Me.Enabled = True
+        ' Mono leaves every other window (the start screen too) disabled when a dialog ends by
+        ' hiding itself, as this one does.
+        For Each f As Form In Application.OpenForms
+            f.Enabled = True
+        Next
         ' No choice was made but a dataset is already loaded, so nothing changes.
         If fData.dataSelected Is Nothing And Not security Is Nothing Then
         ElseIf fData.dataSelected Is Nothing Then

@@ -79,13 +79,15 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             Dim n = If(Series.Count = 0, 0, Series.Max(Function(s) s.Points.Count))
             Dim ys = (From s In Series, p In s.Points Where p.YValues.Length > 0 Select p.YValues(0)).ToList()
 
-            ' Value range, widened a little so the extreme points don't sit on the frame.
+            ' Value range, widened to whole steps of 1, 2 or 5 times a power of ten (about five).
             Dim lo = If(ys.Count = 0, 0, ys.Min()), hi = If(ys.Count = 0, 1, ys.Max())
             If area.AxisY.IsStartedFromZero Then lo = Math.Min(lo, 0) : hi = Math.Max(hi, 0)
-            Dim pad = If(hi > lo, (hi - lo) * 0.05, Math.Max(Math.Abs(hi) * 0.1, 1))
-            If lo <> 0 OrElse hi = 0 Then lo -= pad
-            If hi <> 0 OrElse lo = 0 Then hi += pad
-            Dim ticks = Enumerable.Range(0, 6).Select(Function(i) lo + (hi - lo) * i / 5).ToList()
+            Dim raw = If(hi > lo, (hi - lo) / 5, Math.Max(Math.Abs(hi), 1) / 5)
+            If hi = lo Then lo -= 2 * raw : hi += 2 * raw
+            Dim pow = Math.Pow(10, Math.Floor(Math.Log10(raw)))
+            Dim stepY = pow * {1, 2, 5, 10}.First(Function(f) f * pow >= raw * 0.999)
+            Dim ticks = Enumerable.Range(CInt(Math.Floor(lo / stepY)), CInt(Math.Ceiling(hi / stepY) - Math.Floor(lo / stepY)) + 1).Select(Function(k) k * stepY).ToList()
+            lo = ticks.First() : hi = ticks.Last()
 
             ' Room for the Y labels on the left and the point labels below, turned upright when
             ' they are wider than a point's slot.
@@ -120,13 +122,16 @@ Namespace System.Windows.Forms.DataVisualization.Charting
 
                 ' Point labels, every step-th one where upright labels would overlap.
                 Dim stepBy = If(upright, Math.Max(1, CInt(Math.Ceiling(Font.Height / slotW))), 1)
-                Using fmt As New StringFormat With {.Alignment = StringAlignment.Center}
-                    If upright Then fmt.FormatFlags = StringFormatFlags.DirectionVertical : fmt.Alignment = StringAlignment.Near
+                Using fmt As New StringFormat With {.Alignment = If(upright, StringAlignment.Near, StringAlignment.Center)}
                     For i = 0 To n - 1 Step stepBy
                         Dim cx = plot.Left + (i + 0.5F) * slotW
-                        Dim r = If(upright, New RectangleF(cx - Font.Height / 2.0F, plot.Bottom + 3, Font.Height + 2, bottom),
-                                   New RectangleF(cx - slotW / 2, plot.Bottom + 3, slotW, Font.Height + 2))
+                        Dim saved = g.Save()
+                        g.TranslateTransform(cx, plot.Bottom + 3)
+                        If upright Then g.RotateTransform(90)
+                        Dim r = If(upright, New RectangleF(0, -Font.Height / 2.0F, bottom, Font.Height + 2),
+                                   New RectangleF(-slotW / 2, 0, slotW, Font.Height + 2))
                         g.DrawString(labels(i), Font, fore, r, fmt)
+                        g.Restore(saved)
                     Next
                 End Using
 

@@ -76,7 +76,7 @@ Public Class ExcelTests
                      cells(sheet("VMDMSM;1Stage_Table"), "D2"))
 
         g.TabControl1.SelectedTab = g.tbComparisons
-        g.cmbCompare.SelectedItem = "Calculated Value"
+        g.cmbCompare.SelectedIndex = g.cmbCompare.Items.Cast(Of comboBoxItems).ToList.FindIndex(Function(c) c.strItem = "Calculated Value")
         g.cmbCompareBy.SelectedItem = "Industry"
         g.btnCompare.PerformClick()
         DatasetTests.click(g.ExportToExcelToolStripMenuItem)
@@ -125,7 +125,13 @@ Public Class ExcelTests
     End Sub
 
     <Fact>
-    Public Sub ExitAfterAnExportClosesExcelWithoutAnError()
+    Public Sub ExitFromTheStartScreenAfterAnExportClosesExcelWithoutAnError()
+        Dim start As frmVTStartup = Global.solbeRio.My.MyProject.Forms.frmVTStartup
+        start.Show()
+        Assert.True(DatasetTests.answering(Sub() GetType(frmValuation).GetMethod("downloadDataMenu", flags).Invoke(New frmValuation, Nothing),
+                                           Sub(f) DatasetTests.click(CType(f, frmDataSelect).pbCancel)))
+        Assert.True(start.Enabled)
+        start.Hide()
         Dim viewer As New frmViewer
         viewer.secDisplayBook = New Excel.Application().Workbooks.Add()
         vList = New List(Of frmViewer) From {viewer}
