@@ -53,6 +53,9 @@ Module Server
                 body = Text.Encoding.UTF8.GetBytes(status & " " & urlPath)
             End If
             Console.WriteLine(req.HttpMethod & " " & req.Url.ToString & " " & status)
+            ' Each answer closes its connection: Mono's WCF client now and then missed an answer sent on a
+            ' connection that it kept open from an earlier call, and timed out.
+            ctx.Response.KeepAlive = False
             ctx.Response.StatusCode = status
             ctx.Response.ContentType = type
             ctx.Response.ContentLength64 = body.Length

@@ -4,8 +4,9 @@ Imports System.Reflection
 
 ''' <summary>
 ''' Starts the stand-in server of stubs/server when nothing listens on 127.0.0.1:18080, and stops
-''' it again. Without http_proxy in the environment, the default proxy is pointed at it, as
-''' http_proxy points the program's.
+''' it again, waiting until it has ended so the next class's fixture doesn't find it still there.
+''' Without http_proxy in the environment, the default proxy is pointed at it, as http_proxy
+''' points the program's.
 ''' </summary>
 Public Class StandInServer
     Implements IDisposable
@@ -27,7 +28,9 @@ Public Class StandInServer
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If started IsNot Nothing Then started.Kill()
+        If started Is Nothing Then Exit Sub
+        started.Kill()
+        started.WaitForExit()
     End Sub
 End Class
 
@@ -37,23 +40,11 @@ End Class
 ''' then the parse rules they rest on. Modal dialogs are answered by a timer inside their loop.
 ''' </summary>
 Public Class DataTests
-    Implements IClassFixture(Of StandInServer), IDisposable
+    Implements IClassFixture(Of StandInServer)
     Private Const flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
-    Private ReadOnly temp As String = Path.Combine(Path.GetTempPath, "dataTests" & Guid.NewGuid.ToString("N")) & "/"
 
     Public Sub New(ByVal server As StandInServer)
-        initializeCommonVariables()
-        strGARRERIAPath = "http://www.primaryhost.example/"
-        stV = "public/modules/valuationTutor/"
-        tempFilePath = temp
-        Directory.CreateDirectory(tempFilePath & "vt")
-        tickerRules = Nothing
-        boolDemoVersion = True
-        strAuthString = "Demo version"
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Directory.Delete(temp, True)
+        reset()
     End Sub
 
     ''' <summary>Behind the demo check, as a signed-in user, with the session check just made.</summary>
@@ -151,7 +142,7 @@ Public Class DataTests
         signedIn()
         timeLastChecked = Now.AddMinutes(-minutesCheck)
         Using owner As New Form
-            answering(Sub() checkLoginStatus(owner), Sub(f) f.Hide(), press("OK"))
+            answering(Sub() checkLoginStatus(owner), Sub(f) f.Close(), press("OK"))
         End Using
         Assert.True(boolDemoVersion)
         Assert.Equal(cDemoVersion, strAuthString)
@@ -207,7 +198,7 @@ Public Class DataTests
             signedIn()
             security("Woodgrove Bank").stockSelected = "False"
             Dim original As Dictionary(Of String, String) = security.ToDictionary(Function(p) p.Key, Function(p) p.Value.saveToFile(False))
-            Dim all As String = temp & "all.txtvt", selected As String = temp & "selected.txtvt"
+            Dim all As String = tempFilePath & "all.txtvt", selected As String = tempFilePath & "selected.txtvt"
             answering(Sub() click(fv.ToolStripMenuItemSaveFile), fileName(all, "Save"))
             answering(Sub() click(fv.ToolStripMenuItem7), fileName(selected, "Save"))
             Assert.NotEqual("", Decompress(File.ReadAllText(all)))

@@ -14,6 +14,7 @@ Public Class DatasetTests
     Private Shared ReadOnly forms As Global.solbeRio.My.MyProject.MyForms = Global.solbeRio.My.MyProject.Forms
 
     Public Sub New(ByVal server As StandInServer)
+        reset()
         loadDataset()
     End Sub
 
@@ -57,10 +58,6 @@ Public Class DatasetTests
 
     ''' <summary>Three stocks read as the loader reads a dataset; Alpha's sector line lists its own denominators.</summary>
     Friend Shared Sub loadDataset()
-        initializeCommonVariables()
-        strGARRERIAPath = "http://www.primaryhost.example/"
-        stV = "public/modules/valuationTutor/"
-        boolDemoVersion = True
         setTickerRules()
         security = New Dictionary(Of String, clsSecurity)
         Dim loader As New clsProcessDataContents With {.contents = String.Join(Environment.NewLine, {
@@ -145,9 +142,6 @@ Public Class DatasetTests
 
     <Fact>
     Public Sub AnotherTickerWindowAddsOverridesSavesAndDeletesTickersInEveryWindow()
-        contentFilingType = ""
-        myTickers = Nothing
-        myInfoWindows = Nothing
         Dim v As New frmValuation
         Assert.True(answering(Sub() click(v.btnNew), press("OK")))
         Assert.Null(myInfoWindows)
@@ -211,7 +205,6 @@ Public Class DatasetTests
 
     <Fact>
     Public Sub ProblemSpreadsheetsListTheServersFilesAndOpenOneInExcel()
-        myExcel = Nothing
         Dim v As New frmValuation
         Assert.True(addXLS(v.tsCMBXLS))
         Assert.Equal({"Select a spreadsheet", "RatioAnalysisProblems.xls", "DividendModelProblems.xls"}, v.tsCMBXLS.Items.Cast(Of Object).Select(Function(i) i.ToString))

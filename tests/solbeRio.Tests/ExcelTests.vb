@@ -10,12 +10,12 @@ Public Class ExcelTests
     Private Const flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
     Public Sub New(ByVal server As StandInServer)
+        reset()
         DatasetTests.loadDataset()
         boolDemoVersion = False
         emailAdd = "pat@firm.example"
         strAuthString = cLoggedIn & " as " & emailAdd
         timeLastChecked = Now
-        myExcel = Nothing
     End Sub
 
     ''' <summary>The workspace with the one-stage dividend model calculated for the first stock.</summary>

@@ -5,6 +5,10 @@ Imports System.Reflection
 ''' menu handlers on a dataset built as the loader builds it (setField1 lines).
 ''' </summary>
 Public Class FormsTests
+    Public Sub New()
+        reset()
+    End Sub
+
     Private Shared Sub click(ByVal item As ToolStripItem)
         GetType(ToolStripItem).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(item, {EventArgs.Empty})
     End Sub

@@ -16,6 +16,7 @@ Public Class InstallerTests
     Private ReadOnly exeDir As String
 
     Public Sub New(ByVal server As StandInServer)
+        reset()
         If Environment.GetEnvironmentVariable("http_proxy") Is Nothing Then Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:18080")
         Global.LordeRel.My.Settings.IEProxy = True
         Directory.CreateDirectory(temp)
@@ -52,7 +53,7 @@ Public Class InstallerTests
             AddHandler t.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso Not seen.Contains(x)).ToList
                                        texts.Add(String.Join(Environment.NewLine, {f.Text}.Concat(f.Controls.Cast(Of Control).Select(Function(c) c.Text))))
-                                       f.Hide()
+                                       f.Close()
                                    Next
                                End Sub
             t.Start()

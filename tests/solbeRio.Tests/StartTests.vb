@@ -9,6 +9,10 @@ Imports Microsoft.VisualBasic.ApplicationServices
 Public Class StartTests
     Private Shared ReadOnly forms As Global.solbeRio.My.MyProject.MyForms = Global.solbeRio.My.MyProject.Forms
 
+    Public Sub New()
+        reset()
+    End Sub
+
     ''' <summary>Runs the application's Startup as My.Application.Run does; True when the start goes on.</summary>
     Private Shared Function runStartup(ByVal app As Global.solbeRio.My.MyApplication) As Boolean
         Dim onStartup As MethodInfo = GetType(WindowsFormsApplicationBase).GetMethod("OnStartup", BindingFlags.NonPublic Or BindingFlags.Instance)
@@ -35,8 +39,9 @@ Public Class StartTests
     Private Shared Function messageShownBy(ByVal c As Control) As String
         Dim text As String = Nothing
         answerDialog(Sub()
-                         If forms.frmMessage.Visible Then text = forms.frmMessage.Label1.Text
-                         forms.frmMessage.Hide()
+                         If Not forms.frmMessage.Visible Then Exit Sub
+                         text = forms.frmMessage.Label1.Text
+                         forms.frmMessage.btnOK.PerformClick()
                      End Sub, Sub() click(c))
         Return text
     End Function

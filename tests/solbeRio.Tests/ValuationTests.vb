@@ -5,8 +5,11 @@ Imports System.Reflection
 ''' the model and rate trees of frmValuation, showparameters and calculate, the option calculator.
 ''' </summary>
 Public Class ValuationTests
-
     Private Const flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+
+    Public Sub New()
+        reset()
+    End Sub
 
     ''' <summary>A stock as a dataset line "name=field=value" sets it.</summary>
     Private Shared Function stock(ByVal name As String, ByVal ParamArray lines() As String) As clsSecurity

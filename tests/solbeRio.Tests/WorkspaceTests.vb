@@ -16,14 +16,11 @@ Public Class WorkspaceTests
 
     ''' <summary>Twelve stocks in three sectors, read as the loader reads a dataset.</summary>
     Public Sub New(ByVal server As StandInServer)
-        initializeCommonVariables()
-        strGARRERIAPath = "http://www.primaryhost.example/"
-        stV = "public/modules/valuationTutor/"
+        reset()
         boolDemoVersion = False
         emailAdd = "pat@firm.example"
         strAuthString = cLoggedIn & " as " & emailAdd
         timeLastChecked = Now
-        boolCalcAll = False
         security = New Dictionary(Of String, clsSecurity)
         Dim lines As New List(Of String)
         For i As Integer = 0 To prices.Length - 1
