@@ -322,9 +322,16 @@ Partial Public Module modValuation
         For t As Integer = 1 To years
             pv += D0 * (1 + g1) ^ t / (1 + k1) ^ t
         Next
-        If init = 0 Then init = D0
-        pv += init * (1 + g1) ^ years * (1 + g2) / (k2 - g2) / (1 + k1) ^ years
+        pv += stageTwoValue(D0, g1, years, g2, k2, init) / (1 + k1) ^ years
         Return pv / (1 + k1) ^ (n - 1)
+    End Function
+
+    ''' <summary>
+    ''' The stage 2 perpetuity at the end of stage 1: init (D0 when 0) grown through stage 1, then
+    ''' growing at g2 and capitalized at k2.
+    ''' </summary>
+    Private Function stageTwoValue(ByVal D0 As Double, ByVal g1 As Double, ByVal years As Integer, ByVal g2 As Double, ByVal k2 As Double, ByVal init As Double) As Double
+        Return If(init = 0, D0, init) * (1 + g1) ^ years * (1 + g2) / (k2 - g2)
     End Function
 
     ''' <summary>
@@ -502,7 +509,7 @@ Partial Public Module modValuation
             labels.Add("Year " & t & " " & cf)
             values.Add(d0 * (1 + g1) ^ t)
         Next
-        Dim tv As Single = If(init = 0, d0, init) * (1 + g1) ^ years * (1 + g2) / (k2 - g2)
+        Dim tv As Single = stageTwoValue(d0, g1, years, g2, k2, init)
         labels.AddRange(New String() {"Stage 2 Growth Rate", "Stage 2 Discount Rate", "Stage 2 Value at Year " & years, "Present Value of Stage 2", "Intrinsic Value", "Stock Price", "Implied Expected Return", "Implied Growth Rate"})
         values.AddRange(New Single() {g2, k2, tv, tv / (1 + k1) ^ years, twoStage(d0, g1, k1, years, g2, k2, init), price, _
                         twoStageER(price, 1, d0, g1, years, g2, init), twoStageEG(price, 1, d0, k1, years, k2, init)})
