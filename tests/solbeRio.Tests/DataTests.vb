@@ -55,16 +55,8 @@ Public Class DataTests
         timeLastChecked = Now
     End Sub
 
-    Private Shared Sub click(ByVal item As Object)
-        item.GetType.GetMethod("OnClick", flags, Nothing, {GetType(EventArgs)}, Nothing).Invoke(item, {EventArgs.Empty})
-    End Sub
-
     Private Shared Function run(ByVal target As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
         Return target.GetType.GetMethod(name, flags).Invoke(target, args)
-    End Function
-
-    Private Shared Function controls(ByVal c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(controls(x)))
     End Function
 
     ''' <summary>Runs act; answers(i) gets the i-th dialog that shows meanwhile.</summary>
@@ -84,19 +76,6 @@ Public Class DataTests
         End Using
         Assert.Equal(answers.Length, k)
     End Sub
-
-    Private Shared Function press(ByVal text As String) As Action(Of Form)
-        Return Sub(f) controls(f).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = text).PerformClick()
-    End Function
-
-    ''' <summary>Answers a file dialog with a file name.</summary>
-    Private Shared Function fileName(ByVal name As String, ByVal button As String) As Action(Of Form)
-        Return Sub(f)
-                   Dim label As Control = controls(f).First(Function(c) c.Text = "File name:")
-                   controls(f).OfType(Of ComboBox).OrderBy(Function(c) Math.Abs(c.Top - label.Top)).First.Text = name
-                   press(button)(f)
-               End Sub
-    End Function
 
     Private Shared Sub pumpUntil(ByVal done As Func(Of Boolean))
         Dim until As Date = Now.AddSeconds(20)

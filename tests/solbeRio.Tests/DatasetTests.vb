@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 
 ' The tests share the program's module state and its default forms, so they run one at a time.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -18,11 +17,6 @@ Public Class DatasetTests
         loadDataset()
     End Sub
 
-    ''' <summary>Clicks a menu item, or a button of a window that isn't shown.</summary>
-    Friend Shared Sub click(ByVal item As Object)
-        item.GetType.GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {GetType(EventArgs)}, Nothing).Invoke(item, {EventArgs.Empty})
-    End Sub
-
     ''' <summary>Runs act while a timer hands the first modal dialog it opens to answer; True when one opened.</summary>
     Friend Shared Function answering(ByVal act As Action, ByVal answer As Action(Of Form)) As Boolean
         Dim before As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
@@ -38,22 +32,6 @@ Public Class DatasetTests
             act()
         End Using
         Return answered
-    End Function
-
-    Private Shared Function controls(ByVal c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(controls(x)))
-    End Function
-
-    Friend Shared Function press(ByVal text As String) As Action(Of Form)
-        Return Sub(f) controls(f).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = text).PerformClick()
-    End Function
-
-    Private Shared Function fileName(ByVal name As String, ByVal button As String) As Action(Of Form)
-        Return Sub(f)
-                   Dim label As Control = controls(f).First(Function(c) c.Text = "File name:")
-                   controls(f).OfType(Of ComboBox).OrderBy(Function(c) Math.Abs(c.Top - label.Top)).First.Text = name
-                   press(button)(f)
-               End Sub
     End Function
 
     ''' <summary>Three stocks read as the loader reads a dataset; Alpha's sector line lists its own denominators.</summary>

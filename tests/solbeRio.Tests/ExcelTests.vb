@@ -18,21 +18,6 @@ Public Class ExcelTests
         timeLastChecked = Now
     End Sub
 
-    ''' <summary>The workspace with the one-stage dividend model calculated for the first stock.</summary>
-    Private Shared Function calculated() As frmValuation
-        Dim v As New frmValuation
-        initialize()
-        addDescriptions()
-        GetType(frmValuation).GetField("dgData", flags).SetValue(v, New clsGrdData With {.dg = v.DataGridView1})
-        GetType(frmValuation).GetMethod("addVTModels", flags).Invoke(v, Nothing)
-        v.acceptSelections()
-        v.TreeView1.SelectedNode = v.TreeView1.Nodes.Find(cmDiv1, True)(0)
-        v.tvDisc1.SelectedNode = v.tvDisc1.Nodes(0).Nodes("1")
-        GetType(frmValuation).GetMethod("showSelections", flags).Invoke(v, Nothing)
-        DatasetTests.click(v.cmdCalculate)
-        Return v
-    End Function
-
     Private Shared Function sheet(ByVal name As String) As Excel.Worksheet
         Return myExcel.Workbooks(1).Worksheets.Cast(Of Excel.Worksheet).Single(Function(s) s.Name = name)
     End Function
@@ -49,29 +34,29 @@ Public Class ExcelTests
 
     <Fact>
     Public Sub ValuationGridExportAddsTheModelsSheetAndAsksBeforeOverwriting()
-        Dim v As frmValuation = calculated()
+        Dim v As frmValuation = WorkspaceTests.calculated()
         Dim dg As DataGridView = v.DataGridView1
         Dim r As Integer = dg.Rows.Cast(Of DataGridViewRow).First(Function(x) CStr(x.Cells(0).Value) = "Calculated Value").Index
         Dim value As String = "B" & r + 2
-        Assert.False(DatasetTests.answering(Sub() DatasetTests.click(v.btnExportExcel), DatasetTests.press("OK")))
+        Assert.False(DatasetTests.answering(Sub() click(v.btnExportExcel), press("OK")))
         Dim ws As Excel.Worksheet = sheet("VMDMSM_1Stage")
         Assert.Equal(asOf(), ws.Range("A1").Value)
         Assert.Equal({"Calculated Value", dg(1, r).Value}, {ws.Range("A" & r + 2).Value, ws.Range(value).Value})
 
         ws.Range(value).Value = "edited"
-        Assert.True(DatasetTests.answering(Sub() DatasetTests.click(v.btnExportExcel), DatasetTests.press("No")))
+        Assert.True(DatasetTests.answering(Sub() click(v.btnExportExcel), press("No")))
         Assert.Equal("edited", ws.Range(value).Value)
-        Assert.True(DatasetTests.answering(Sub() DatasetTests.click(v.btnExportExcel), DatasetTests.press("Yes")))
+        Assert.True(DatasetTests.answering(Sub() click(v.btnExportExcel), press("Yes")))
         Assert.Equal(dg(1, r).Value, ws.Range(value).Value)
         Assert.Equal(2, myExcel.Workbooks(1).Worksheets.Count)
     End Sub
 
     <Fact>
     Public Sub GridWindowExportsItsTableAndComparisonToTheirOwnSheets()
-        Dim v As frmValuation = calculated()
+        Dim v As frmValuation = WorkspaceTests.calculated()
         v.recalcAll(True)
         Dim g As frmSecurity = Global.solbeRio.My.MyProject.Forms.frmSecurity
-        DatasetTests.click(g.ExportToExcelToolStripMenuItem)
+        click(g.ExportToExcelToolStripMenuItem)
         Assert.Equal(g.Text & " " & asOf() & "|Sector|Industry|SIC Code|Alpha Corp|Technology|Software|7372",
                      cells(sheet("VMDMSM;1Stage_Table"), "D2"))
 
@@ -79,7 +64,7 @@ Public Class ExcelTests
         g.cmbCompare.SelectedIndex = g.cmbCompare.Items.Cast(Of comboBoxItems).ToList.FindIndex(Function(c) c.strItem = "Calculated Value")
         g.cmbCompareBy.SelectedItem = "Industry"
         g.btnCompare.PerformClick()
-        DatasetTests.click(g.ExportToExcelToolStripMenuItem)
+        click(g.ExportToExcelToolStripMenuItem)
         Assert.Equal(g.Text & " " & asOf() & "|Industry|Calculated Value|Alpha Corp|Software|" & CStr(g.dgCompare(2, 0).Value),
                      cells(sheet("VMDMSM;1Stage_Comp"), "C2"))
         g.Hide()
@@ -87,8 +72,8 @@ Public Class ExcelTests
 
     <Fact>
     Public Sub DetailsWindowExportsItsWorking()
-        calculated()
-        DatasetTests.click(fDetails.ExportToExcelToolStripMenuItem)
+        WorkspaceTests.calculated()
+        click(fDetails.ExportToExcelToolStripMenuItem)
         Assert.Equal(fDetails.Text & " " & asOf() & "||||Current Dividend (D0)|" & CStr(fDetails.DataGrid1(1, 1).Value),
                      cells(sheet("VMDMSM;1Stage"), "B3"))
         fDetails.Hide()
@@ -116,7 +101,7 @@ Public Class ExcelTests
             h.cmbDataType.SelectedItem = h.cmbDataType.Items.Cast(Of comboBoxItems).First(Function(c) c.strItem = "Historical Corporate Bond Yields")
             h.cmbDataItems.SelectedItem = "AAA Yield"
             h.cmdPlotData.PerformClick()
-            DatasetTests.click(h.EToolStripMenuItem)
+            click(h.EToolStripMenuItem)
             Assert.Equal(asOf() & "|AAA Yield|" & CStr(h.dg1(0, 0).Value) & "|" & CStr(h.dg1(1, 0).Value),
                          cells(sheet(New clsGARRERIAExcel().convertSheetName(h.dg1.Tag)), "B2"))
         Finally
@@ -129,7 +114,7 @@ Public Class ExcelTests
         Dim start As frmVTStartup = Global.solbeRio.My.MyProject.Forms.frmVTStartup
         start.Show()
         Assert.True(DatasetTests.answering(Sub() GetType(frmValuation).GetMethod("downloadDataMenu", flags).Invoke(New frmValuation, Nothing),
-                                           Sub(f) DatasetTests.click(CType(f, frmDataSelect).pbCancel)))
+                                           Sub(f) click(CType(f, frmDataSelect).pbCancel)))
         Assert.True(start.Enabled)
         start.Hide()
         Dim viewer As New frmViewer

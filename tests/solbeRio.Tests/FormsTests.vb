@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' The workspace's regression calculator and Create New Stock, opened through frmValuation's own
 ''' menu handlers on a dataset built as the loader builds it (setField1 lines).
@@ -7,10 +5,6 @@ Imports System.Reflection
 Public Class FormsTests
     Public Sub New()
         reset()
-    End Sub
-
-    Private Shared Sub click(ByVal item As ToolStripItem)
-        GetType(ToolStripItem).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(item, {EventArgs.Empty})
     End Sub
 
     ''' <summary>Clicks item; a timer inside the modal loop that opens hands answer the open dialog of type T.</summary>

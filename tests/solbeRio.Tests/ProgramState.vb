@@ -22,18 +22,16 @@ Friend Module ProgramState
         fDetails = Nothing : myInfoWindows = Nothing : vList = New List(Of frmViewer) : myExcel = Nothing
         security = Nothing : tickerSecurity = Nothing : myTickers = Nothing : tickerRules = Nothing
         filingTypes = Nothing : contentFilingType = "" : boolCalcAll = False
-        myProxy = Nothing : myWebProxy = Nothing : MySettings = New clsSettings
+        myProxy = Nothing : myWebProxy = Nothing
 
-        ' As My.Application's Startup sets them, then the sign-in's Demo button.
+        ' As My.Application's Startup sets them, with no saved settings and the run's own folder,
+        ' then the sign-in's Demo button.
+        Global.solbeRio.My.MyApplication.setGlobals()
+        MySettings = New clsSettings
         If Directory.Exists(folder) Then Directory.Delete(folder, True)
         If watchdog Is Nothing Then AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() Directory.Delete(folder, True)
         tempFilePath = folder
         Directory.CreateDirectory(tempFilePath & "vt")
-        appStartupPath = Application.StartupPath
-        strGARRERIAPath = "http://www.primaryhost.example/"
-        stV = "public/modules/valuationTutor/"
-        stVText = "public/texts/valuationtutor/valuationtutortext/fsatutortext.htm"
-        initializeCommonVariables()
         boolDemoVersion = True : strAuthString = "Demo version" : emailAdd = Nothing : timeLastChecked = Nothing
 
         ' A dialog that no test answers within ten seconds is closed, so it can't hang the run.

@@ -31,10 +31,6 @@ Public Class StartTests
         End Using
     End Sub
 
-    Private Shared Sub click(ByVal c As Control)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
-    End Sub
-
     ''' <summary>The dialog's text when click(c) shows frmMessage; Nothing when it does not.</summary>
     Private Shared Function messageShownBy(ByVal c As Control) As String
         Dim text As String = Nothing

@@ -35,12 +35,8 @@ Public Class WorkspaceTests
         initializeLists()
     End Sub
 
-    Private Shared Sub click(ByVal item As Object)
-        DatasetTests.click(item)
-    End Sub
-
-    ''' <summary>The workspace after Calculate with the one-stage dividend model for Stock A.</summary>
-    Private Shared Function calculated() As frmValuation
+    ''' <summary>The workspace after Calculate with the one-stage dividend model for the first stock.</summary>
+    Friend Shared Function calculated() As frmValuation
         Dim v As New frmValuation
         initialize()
         addDescriptions()
@@ -148,7 +144,7 @@ Public Class WorkspaceTests
         boolDemoVersion = True
         Dim f As frmSecurity = datasetWindow()
         Assert.Equal(6, f.dg1.RowCount)
-        Assert.True(DatasetTests.answering(Sub() click(f.btnDeciles), DatasetTests.press("OK")))
+        Assert.True(DatasetTests.answering(Sub() click(f.btnDeciles), press("OK")))
         Dim d As frmSupport = GetType(frmSecurity).GetField("fDecile", flags).GetValue(f)
         Assert.False(d.Visible)
 

@@ -8,6 +8,15 @@ Namespace My
         ''' signing in or choosing the demo, the start screen does not open.
         ''' </summary>
         Private Sub MyApplication_Startup(ByVal sender As Object, ByVal e As Microsoft.VisualBasic.ApplicationServices.StartupEventArgs) Handles Me.Startup
+            setGlobals()
+            frmAuthenticate.ShowDialog()
+            e.Cancel = (strAuthString = "")
+        End Sub
+
+        ''' <summary>
+        ''' The folders, the server paths, the common variables and the saved settings.
+        ''' </summary>
+        Friend Shared Sub setGlobals()
             tempFilePath = IO.Path.GetTempPath
             IO.Directory.CreateDirectory(tempFilePath & "vt")
             appStartupPath = Global.System.Windows.Forms.Application.StartupPath
@@ -16,9 +25,6 @@ Namespace My
             stVText = "public/texts/valuationtutor/valuationtutortext/fsatutortext.htm"
             initializeCommonVariables()
             modVTIDX.MySettings.read()
-
-            frmAuthenticate.ShowDialog()
-            e.Cancel = (strAuthString = "")
         End Sub
     End Class
 End Namespace
