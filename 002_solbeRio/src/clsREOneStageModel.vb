@@ -42,7 +42,7 @@ Public Class clsREOneStageModel
                      cSecurity.getValue("Comprehensive Income 1"), _
                      grd, inputColor)
         Call setGrid("Growth Rate", _
-                     cSecurity.getValue("Stage 1 Growth Rate"), _
+                     cSecurity.getValue("Growth Rate"), _
                      grd, inputColor)
     End Function
     Public Overrides Sub calculate1(ByVal cSecurity As clsSecurity, _

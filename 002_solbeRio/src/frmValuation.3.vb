@@ -94,8 +94,7 @@ Partial Public Class frmValuation
                     rate2 = ""
                     Return
                 End If
-                strModel &= tvDisc1.SelectedNode.FullPath & Environment.NewLine
-                strModel &= tvDisc2.SelectedNode.FullPath
+                strModel &= Environment.NewLine & tvDisc2.SelectedNode.FullPath
                 lblModel.Text = strModel.Replace("\", "; ")
                 setlabeltext(lblStatus, "", Color.LightGreen, Color.Black)
                 modelSelected = TreeView1.SelectedNode.Name
@@ -355,9 +354,9 @@ Partial Public Class frmValuation
                 face.contents = contents.Substring(0, counter)
                 thr = New System.Threading.Thread(AddressOf face.processDataSubString)
                 thr.Start()
-                ' Skips the two-character CR LF that ends the chunk, so the next chunk starts at
-                ' the beginning of a record.
-                contents = contents.Substring(counter + 2)
+                ' Skips the line break that ends the chunk, so the next chunk starts at the
+                ' beginning of a record.
+                contents = contents.Substring(counter + Environment.NewLine.Length)
                 ' Chunks run one at a time: each waits for its thread to finish, and DoEvents
                 ' keeps the form repainting meanwhile.
                 Do While thr.IsAlive = True

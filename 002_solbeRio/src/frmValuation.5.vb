@@ -104,6 +104,7 @@ Partial Public Class frmValuation
 
             frmDataEdit.setData(s, DataGridView1)
             frmDataEdit.ShowDialog()
+            enableWindows()
             ' Runs after the modal editor closes, so edits made there are shown.
             showparameters(True)
 

@@ -415,6 +415,7 @@ Partial Public Class frmValuation
             Dim st As clsSecurity = security.Item(cmbSecurity.Text)
             frmDataEdit.setData(st, Nothing)
             frmDataEdit.ShowDialog()
+            enableWindows()
             showparameters(True)
         End If
     End Sub
@@ -431,11 +432,7 @@ Partial Public Class frmValuation
         checkLoginStatus(Me)
         Dim fData As frmDataSelect = modValuation.fData
         fData.ShowDialog(Me)
-        ' Mono leaves every other window (the start screen too) disabled when a dialog ends by
-        ' hiding itself, as this one does.
-        For Each f As Form In Application.OpenForms
-            f.Enabled = True
-        Next
+        enableWindows()
         ' No choice was made but a dataset is already loaded, so nothing changes.
         If fData.dataSelected Is Nothing And Not security Is Nothing Then
         ElseIf fData.dataSelected Is Nothing Then
@@ -571,6 +568,7 @@ Partial Public Class frmValuation
         Dim ff As New frmAuthenticate
         ff.TabControl1.SelectedIndex = 1
         ff.ShowDialog()
+        enableWindows()
     End Sub
 
     Private Sub LoadSequenceToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoadSequenceToolStripMenuItem.Click

@@ -52,6 +52,16 @@ Public Module garreriaCommon
     End Sub
 
     ''' <summary>
+    ''' Enables every window of the program again. Called after each modal dialog that can end by
+    ''' hiding itself: Mono then leaves the program's other windows disabled.
+    ''' </summary>
+    Public Sub enableWindows()
+        For Each f As Form In Application.OpenForms
+            f.Enabled = True
+        Next
+    End Sub
+
+    ''' <summary>
     ''' The drop-down list is made wide enough for the longest item.
     ''' </summary>
     Public Sub autoSizeComboBox(ByVal cmb As ComboBox)

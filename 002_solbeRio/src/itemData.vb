@@ -100,10 +100,12 @@ Public Class itemData
         Dim nObs, uB As Integer
 
         uB = values.GetUpperBound(0)
-        ' Index 0 is only read as a previous value, never as an observation. An iStart past the
-        ' end or an iEnd below 1 widens the range to the whole series.
-        If iStart < 1 Then iStart = 1
-        If iStart > uB Then iStart = 1
+        ' Index 0 holds no value. Levels start at index 1; changes, log changes and returns read
+        ' the value before each one, so they start at index 2. An iStart past the end or an iEnd
+        ' below 1 widens the range to the whole series.
+        Dim iFirst As Integer = If(retType = cRetLevel, 1, 2)
+        If iStart < iFirst Then iStart = iFirst
+        If iStart > uB Then iStart = iFirst
         If iEnd < 1 Then iEnd = uB
         If iEnd > uB Then iEnd = uB
         nObs = iEnd - iStart + 1

@@ -85,6 +85,7 @@ Module modVTIDX
 
                     hideOtherWindows(mainfrm)
                     .ShowDialog()
+                    enableWindows()
                     If boolDemoVersion = True Then
                         myMsgBox("Without proper authentication, the application will now run in demo mode")
                     End If

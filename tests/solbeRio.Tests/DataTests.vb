@@ -121,10 +121,12 @@ Public Class DataTests
         signedIn()
         timeLastChecked = Now.AddMinutes(-minutesCheck)
         Using owner As New Form
-            answering(Sub() checkLoginStatus(owner), Sub(f) f.Close(), press("OK"))
+            owner.Show()
+            answering(Sub() checkLoginStatus(owner), press("Run Demo"), press("OK"))
+            Assert.True(owner.Enabled)
         End Using
         Assert.True(boolDemoVersion)
-        Assert.Equal(cDemoVersion, strAuthString)
+        Assert.Equal("Demo version", strAuthString)
     End Sub
 
     <Fact>
@@ -186,6 +188,18 @@ Public Class DataTests
             Assert.Equal(original, security.ToDictionary(Function(p) p.Key, Function(p) p.Value.saveToFile(False)))
             answering(Sub() click(fv.ToolStripMenuOpenFile), fileName(selected, "Open"))
             Assert.Equal(original.Keys.Where(Function(k) k <> "Woodgrove Bank").OrderBy(Function(k) k), security.Keys.OrderBy(Function(k) k))
+
+            ' Over 1,000,000 characters, which the loader reads in pieces.
+            Dim one As String = security("Northwind Beverages").saveToFile(False)
+            Dim loader As New clsProcessDataContents With {.contents = String.Concat(Enumerable.Range(1, 1000000 \ one.Length + 10).Select(Function(i) one.Replace("Northwind Beverages", "Northwind " & i.ToString("D9"))))}
+            security = New Dictionary(Of String, clsSecurity)
+            loader.processDataSubString()
+            original = security.ToDictionary(Function(p) p.Key, Function(p) p.Value.saveToFile(False))
+            Dim large As String = tempFilePath & "large.txtvt"
+            answering(Sub() click(fv.ToolStripMenuItemSaveFile), fileName(large, "Save"))
+            Assert.True(Decompress(File.ReadAllText(large)).Length > 1000000)
+            answering(Sub() click(fv.ToolStripMenuOpenFile), fileName(large, "Open"))
+            Assert.Equal(original, security.ToDictionary(Function(p) p.Key, Function(p) p.Value.saveToFile(False)))
         End Using
     End Sub
 
@@ -267,6 +281,14 @@ Public Class DataTests
             h.cmdStatistics.PerformClick()
             Assert.Equal({"AAA Yield", "BAA Yield"}, {h.dg1(0, 0).Value, h.dg1(0, 1).Value})
             Assert.Equal("Average", h.dg1.Columns(1).HeaderText)
+            ' Changes from the first date: 8.30, 8.44, 8.24, 8.12 and 8.32 change by 0.14, -0.20,
+            ' -0.12 and 0.20, a mean of 0.005 and a volatility of 0.1688.
+            h.rdChanges.Checked = True
+            h.cmbStart.SelectedIndex = 0
+            h.cmbEnd.SelectedIndex = 4
+            h.cmdStatistics.PerformClick()
+            Assert.Equal(0.005, CDbl(h.dg1(1, 0).Value), 4)
+            Assert.Equal(0.1688, CDbl(h.dg1(2, 0).Value), 3)
             h.btnPCA.PerformClick()
             Assert.Equal("PCA_Historical Corporate Bond Yields", h.dg1.Tag)
 

@@ -93,6 +93,7 @@ Public Class ValuationTests
         calculate(f, cmDiv2, "1", "1")
         ' 2.2/1.12 + 2.42/1.12^2 + 2.662/1.12^3 + (2.662 x 1.04 / 0.05)/1.12^3 = 45.1992
         Assert.Equal(45.1992, CDbl(cell(f.DataGridView1, "Calculated Value")), 3)
+        Assert.EndsWith(Environment.NewLine & "Stage 1 Discount Rate; User Defined" & Environment.NewLine & "Stage 2 Discount Rate; User Defined", f.lblModel.Text)
         Assert.Equal("Year 3 Dividend", CStr(fDetails.DataGrid1.Item(0, 6).Value))
         Assert.Equal("1.8948", CStr(fDetails.DataGrid1.Item(2, 6).Value))
     End Sub
@@ -239,6 +240,16 @@ Public Class ValuationTests
         security("ABC").setField1("ABC=Market Price=0.01".Split("="c))
         calculate(f, cmREModel, "1", "1")
         Assert.Equal("N/A", cell(f.DataGridView1, "Expected Return"))
+    End Sub
+
+    <Fact>
+    Public Sub OneStageResidualIncomeShowsTheGrowthRateItUses()
+        Dim f As frmValuation = workspace(stock("ABC", "Market Price=40", "Book Value of Equity=20", "Comprehensive Income 1=3", "Growth Rate=0.04", _
+            "Stage 1 Growth Rate=0.09", "Discount Rate=0.09"))
+        calculate(f, cmREOneStageModel, "1")
+        ' (3 - 0.04 x 20) / (0.09 - 0.04) = 44
+        Assert.Equal(0.04, CDbl(cell(f.DataGridView1, "Growth Rate")), 5)
+        Assert.Equal(44.0, CDbl(cell(f.DataGridView1, "Calculated Value")), 3)
     End Sub
 
 End Class

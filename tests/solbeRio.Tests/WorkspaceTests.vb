@@ -208,6 +208,7 @@ Public Class WorkspaceTests
                                                CType(f, frmDataEdit).btnClose.PerformClick()
                                            End Sub))
         If failure IsNot Nothing Then Throw failure
+        Assert.True(Application.OpenForms.Cast(Of Form).All(Function(f) f.Enabled))
     End Sub
 
     ''' <summary>The cells of the field's row in the given columns.</summary>
@@ -242,6 +243,19 @@ Public Class WorkspaceTests
                                                      Assert.Equal({"1.5000"}, cells(f, "Annual Dividend", "Current Per Share Value"))
                                                  End Sub)
         Assert.Equal({6000.0F, 1.5F}, {security("Stock A").getValue("Net Income"), security("Stock A").getValue("Annual Dividend")})
+    End Sub
+
+    <Fact>
+    Public Sub ChangePasswordLeftWithRunDemoLeavesEveryWindowEnabled()
+        Dim v As frmValuation = calculated()
+        ' The dialog opens on its Change Password tab; Run Demo is on the Sign In tab.
+        Assert.True(DatasetTests.answering(Sub() click(v.ChangePasswordToolStripMenuItem),
+                                           Sub(f)
+                                               CType(f, frmAuthenticate).TabControl1.SelectedIndex = 0
+                                               press("Run Demo")(f)
+                                           End Sub))
+        Assert.True(Application.OpenForms.Cast(Of Form).All(Function(f) f.Enabled))
+        Assert.True(boolDemoVersion)
     End Sub
 
     <Fact>
