@@ -132,6 +132,8 @@ Partial Public Class frmValuation
         myProxy = New System.Net.WebProxy
         myProxy.UseDefaultCredentials = True
         myWebProxy = Nothing
+        ' The saved choice of Options, Use IE Proxy when Downloading.
+        If MySettings.IEProxy Then UseIEProxyWhenDownloadingToolStripMenuItem_Click(Nothing, Nothing)
 
         'Set up the display
         splitUpDown.SplitterDistance = CInt(Me.splitUpDown.Height * 0.55)

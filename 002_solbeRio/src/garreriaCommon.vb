@@ -11,7 +11,7 @@ Public Module garreriaCommon
     ' Server root, ending in "/".
     Public strGARRERIAPath As String
     ' Exactly one of the two is set when the user chose a proxy; downLoadFile and
-    ' downloadTextFile hand on whichever they are given.
+    ' downloadTextFile hand on whichever they are given, and this choice when given none.
     Public myProxy As WebProxy
     Public myWebProxy As IWebProxy
     ' Set by modRTCommon.initializeCommonVariables; numbers and dates are read in this culture.
@@ -310,6 +310,10 @@ Public Module garreriaCommon
 #Region " Files and network "
     Private Function newWebClient(ByVal proxy As WebProxy, ByVal webProxy As IWebProxy) As WebClient
         Dim wc As New WebClient
+        If proxy Is Nothing AndAlso webProxy Is Nothing Then
+            proxy = myProxy
+            webProxy = myWebProxy
+        End If
         If proxy IsNot Nothing Then
             wc.Proxy = proxy
         ElseIf webProxy IsNot Nothing Then

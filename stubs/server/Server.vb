@@ -1,5 +1,6 @@
 ' Stand-in for the web servers that the program and its installer call and that can't be had here:
-' www.primaryhost.example and www.alternatehost.example (datasets, SEC filings, spreadsheets),
+' www.primaryhost.example and www.alternatehost.example (datasets, SEC filings, spreadsheets, the
+' textbook page, also on www.coursehost.example),
 ' www.seriesarchive.example (interest-rate series), www.primary-server.example and
 ' www.mirror-server.example (the installer's files), and the renmeVex sign-in service on
 ' www.licensing-portal.example. Programs reach it through http_proxy=http://127.0.0.1:18080, so the

@@ -5,8 +5,8 @@ Imports System.Reflection
 ''' <summary>
 ''' Starts the stand-in server of stubs/server when nothing listens on 127.0.0.1:18080, and stops
 ''' it again, waiting until it has ended so the next class's fixture doesn't find it still there.
-''' Without http_proxy in the environment, the default proxy is pointed at it, as http_proxy
-''' points the program's.
+''' Without http_proxy in the environment, it is set for this process and the default proxy is
+''' pointed at the server, as http_proxy points the program's.
 ''' </summary>
 Public Class StandInServer
     Implements IDisposable
@@ -24,7 +24,10 @@ Public Class StandInServer
             Assert.Equal(0, p.ExitCode)
             If id <> "" Then started = Process.GetProcessById(CInt(id))
         End Using
-        If Environment.GetEnvironmentVariable("http_proxy") Is Nothing Then WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:18080")
+        If Environment.GetEnvironmentVariable("http_proxy") Is Nothing Then
+            Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:18080")
+            WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:18080")
+        End If
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

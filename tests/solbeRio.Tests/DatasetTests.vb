@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Reflection
 
 ' The tests share the program's module state and its default forms, so they run one at a time.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -171,14 +172,32 @@ Public Class DatasetTests
         Next
     End Sub
 
+    ''' <summary>The workspace as it starts, the dataset dialog cancelled; its IE proxy item.</summary>
+    Private Shared Function startedWorkspaceProxyItem() As ToolStripMenuItem
+        Dim v As New frmValuation
+        Assert.True(answering(Sub() v.Show(), Sub(f) click(CType(f, frmDataSelect).pbCancel)))
+        Return v.UseIEProxyWhenDownloadingToolStripMenuItem
+    End Function
+
     <Fact>
-    Public Sub IEProxyOptionSwitchesDownloadsToTheSystemProxyAndBack()
-        appStartupPath = Path.GetTempPath
-        Dim item As ToolStripMenuItem = New frmValuation().UseIEProxyWhenDownloadingToolStripMenuItem
+    Public Sub IEProxyOptionCarriesTheWorkspacesDownloadsAndIsAppliedAtTheNextStart()
+        appStartupPath = tempFilePath
+        ' The SEC index download, as the viewer starts it.
+        Dim index As Func(Of Boolean) = Function() GetType(frmViewer).GetMethod("downLoadGARRERIAIndex", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(New frmViewer, Nothing)
+        Dim item As ToolStripMenuItem = startedWorkspaceProxyItem()
+        ' Off connects directly, which reaches no stand-in here.
+        Assert.Equal({False, False}, {item.Checked, index()})
         click(item)
-        Assert.Equal({True, True, True}, {item.Checked, MySettings.IEProxy, myWebProxy IsNot Nothing AndAlso myProxy Is Nothing})
+        Assert.Equal({True, True, True}, {item.Checked, MySettings.IEProxy, index()})
+
+        MySettings = New clsSettings
+        MySettings.read()
+        item = startedWorkspaceProxyItem()
+        Assert.Equal({True, True}, {item.Checked, index()})
         click(item)
-        Assert.Equal({False, False, True}, {item.Checked, MySettings.IEProxy, myWebProxy Is Nothing AndAlso myProxy IsNot Nothing})
+        MySettings = New clsSettings
+        MySettings.read()
+        Assert.Equal({False, False}, {item.Checked, MySettings.IEProxy})
     End Sub
 
     <Fact>

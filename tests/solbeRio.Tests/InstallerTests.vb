@@ -5,7 +5,8 @@ Imports LordeRel
 ''' <summary>
 ''' The installer's jobs through its own form against the stand-in server: the start (server choice,
 ''' file list), Download and Run with its skip rule and Stop, Run Installed, the IE proxy option and
-''' About. The user's way to the stand-in is Use IE Proxy, whose system proxy reads http_proxy.
+''' About. The user's way to the stand-in is Use IE Proxy, whose system proxy reads http_proxy,
+''' which the stand-in server's fixture sets when the environment has none.
 ''' Downloads go to a folder of the test's own; the programs they start are ended again.
 ''' </summary>
 Public Class InstallerTests
@@ -17,7 +18,6 @@ Public Class InstallerTests
 
     Public Sub New(ByVal server As StandInServer)
         reset()
-        If Environment.GetEnvironmentVariable("http_proxy") Is Nothing Then Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:18080")
         Global.LordeRel.My.Settings.IEProxy = True
         Directory.CreateDirectory(temp)
         Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
