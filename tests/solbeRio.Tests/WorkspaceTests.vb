@@ -195,7 +195,7 @@ Public Class WorkspaceTests
         Assert.False(d.IsDisposed)
     End Sub
 
-    ''' <summary>Opens Edit Data through item, runs act in it and closes it; a failure inside is raised here.</summary>
+    ''' <summary>Opens Edit Data through item, runs act in it and closes it; a failure inside is raised here. Every window is enabled again after.</summary>
     Private Shared Sub editData(ByVal item As Object, ByVal act As Action(Of frmDataEdit))
         Dim failure As Exception = Nothing
         Assert.True(DatasetTests.answering(Sub() click(item),
