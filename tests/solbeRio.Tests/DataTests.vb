@@ -181,14 +181,16 @@ Public Class DataTests
 
             signedIn()
             security("Woodgrove Bank").stockSelected = "False"
-            Dim original As Dictionary(Of String, String) = security.ToDictionary(Function(p) p.Key, Function(p) p.Value.saveToFile(False))
+            ' Each stock's saved text, as the save writes it.
+            Dim saved As Func(Of Dictionary(Of String, String)) = Function() security.ToDictionary(Function(p) p.Key, Function(p) p.Value.saveToFile(False))
+            Dim original As Dictionary(Of String, String) = saved()
             Dim all As String = tempFilePath & "all.txtvt", selected As String = tempFilePath & "selected.txtvt"
             answering(Sub() click(fv.ToolStripMenuItemSaveFile), fileName(all, "Save"))
             answering(Sub() click(fv.ToolStripMenuItem7), fileName(selected, "Save"))
             Assert.NotEqual("", Decompress(File.ReadAllText(all)))
 
             answering(Sub() click(fv.ToolStripMenuOpenFile), fileName(all, "Open"))
-            Assert.Equal(original, security.ToDictionary(Function(p) p.Key, Function(p) p.Value.saveToFile(False)))
+            Assert.Equal(original, saved())
             answering(Sub() click(fv.ToolStripMenuOpenFile), fileName(selected, "Open"))
             Assert.Equal(original.Keys.Where(Function(k) k <> "Woodgrove Bank").OrderBy(Function(k) k), security.Keys.OrderBy(Function(k) k))
 
@@ -197,12 +199,12 @@ Public Class DataTests
             Dim loader As New clsProcessDataContents With {.contents = String.Concat(Enumerable.Range(1, 1000000 \ one.Length + 10).Select(Function(i) one.Replace("Northwind Beverages", "Northwind " & i.ToString("D9"))))}
             security = New Dictionary(Of String, clsSecurity)
             loader.processDataSubString()
-            original = security.ToDictionary(Function(p) p.Key, Function(p) p.Value.saveToFile(False))
+            original = saved()
             Dim large As String = tempFilePath & "large.txtvt"
             answering(Sub() click(fv.ToolStripMenuItemSaveFile), fileName(large, "Save"))
             Assert.True(Decompress(File.ReadAllText(large)).Length > 1000000)
             answering(Sub() click(fv.ToolStripMenuOpenFile), fileName(large, "Open"))
-            Assert.Equal(original, security.ToDictionary(Function(p) p.Key, Function(p) p.Value.saveToFile(False)))
+            Assert.Equal(original, saved())
         End Using
     End Sub
 
@@ -260,15 +262,21 @@ Public Class DataTests
         End Try
     End Sub
 
+    ''' <summary>The historical data window after Plot of the AAA corporate bond yields.</summary>
+    Friend Shared Function plottedAAAYield() As frmUSHistory
+        Dim h As New frmUSHistory
+        h.Show()
+        h.cmbDataType.SelectedItem = h.cmbDataType.Items.Cast(Of comboBoxItems).First(Function(c) c.strItem = "Historical Corporate Bond Yields")
+        h.cmbDataItems.SelectedItem = "AAA Yield"
+        h.cmdPlotData.PerformClick()
+        Return h
+    End Function
+
     <Fact>
     Public Sub HistoricalDataPlotsSeriesStatisticsPcaAndPastedSeries()
         signedIn()
-        Dim h As New frmUSHistory
+        Dim h As frmUSHistory = plottedAAAYield()
         Try
-            h.Show()
-            h.cmbDataType.SelectedItem = h.cmbDataType.Items.Cast(Of comboBoxItems).First(Function(c) c.strItem = "Historical Corporate Bond Yields")
-            h.cmbDataItems.SelectedItem = "AAA Yield"
-            h.cmdPlotData.PerformClick()
             Assert.Equal("Historical Corporate Bond Yields : AAA Yield", h.lblStatus.Text)
             Assert.Equal(318, h.dg1.Rows.Count)
             Assert.Equal({"1/31/2000", FormatNumber(8.3, 2)}, {h.dg1(0, 0).Value, h.dg1(1, 0).Value})

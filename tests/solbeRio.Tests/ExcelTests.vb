@@ -95,12 +95,8 @@ Public Class ExcelTests
 
     <Fact>
     Public Sub HistoricalDataExportsTheSeries()
-        Dim h As New frmUSHistory
+        Dim h As frmUSHistory = DataTests.plottedAAAYield()
         Try
-            h.Show()
-            h.cmbDataType.SelectedItem = h.cmbDataType.Items.Cast(Of comboBoxItems).First(Function(c) c.strItem = "Historical Corporate Bond Yields")
-            h.cmbDataItems.SelectedItem = "AAA Yield"
-            h.cmdPlotData.PerformClick()
             click(h.EToolStripMenuItem)
             Assert.Equal(asOf() & "|AAA Yield|" & CStr(h.dg1(0, 0).Value) & "|" & CStr(h.dg1(1, 0).Value),
                          cells(sheet(New clsGARRERIAExcel().convertSheetName(h.dg1.Tag)), "B2"))

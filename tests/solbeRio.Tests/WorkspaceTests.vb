@@ -195,6 +195,10 @@ Public Class WorkspaceTests
         Assert.False(d.IsDisposed)
     End Sub
 
+    Private Shared Function everyWindowEnabled() As Boolean
+        Return Application.OpenForms.Cast(Of Form).All(Function(f) f.Enabled)
+    End Function
+
     ''' <summary>Opens Edit Data through item, runs act in it and closes it; a failure inside is raised here. Every window is enabled again after.</summary>
     Private Shared Sub editData(ByVal item As Object, ByVal act As Action(Of frmDataEdit))
         Dim failure As Exception = Nothing
@@ -208,7 +212,7 @@ Public Class WorkspaceTests
                                                CType(f, frmDataEdit).btnClose.PerformClick()
                                            End Sub))
         If failure IsNot Nothing Then Throw failure
-        Assert.True(Application.OpenForms.Cast(Of Form).All(Function(f) f.Enabled))
+        Assert.True(everyWindowEnabled())
     End Sub
 
     ''' <summary>The cells of the field's row in the given columns.</summary>
@@ -254,7 +258,7 @@ Public Class WorkspaceTests
                                                CType(f, frmAuthenticate).TabControl1.SelectedIndex = 0
                                                press("Run Demo")(f)
                                            End Sub))
-        Assert.True(Application.OpenForms.Cast(Of Form).All(Function(f) f.Enabled))
+        Assert.True(everyWindowEnabled())
         Assert.True(boolDemoVersion)
     End Sub
 
