@@ -7,6 +7,8 @@ Imports System.Threading
 Public Class valTutInstaller
     Dim boolStop As Boolean
     Dim boolExeDownloaded As Boolean
+    Dim boolDownloadDone As Boolean
+    Dim boolDownloadFailed As Boolean
     Dim strTempPath As String
     Dim strAppPath As String
     Dim exeName As String
@@ -24,7 +26,7 @@ Public Class valTutInstaller
     Const SW_SHOW = 5
 
     Private Declare Auto Function ShowWindow Lib "user32.dll" (ByVal hwnd As IntPtr, ByVal nCmdShow As Int32) As Int64
-    Private Declare Function SetForegroundWindow Lib "user32" (ByVal hWnd As Long) As Long
+    Private Declare Function SetForegroundWindow Lib "user32" (ByVal hWnd As IntPtr) As Integer
 
     Private Sub frmGARRERIAInstaller_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         lblFileName.Visible = False
@@ -270,6 +272,10 @@ Public Class valTutInstaller
         lblFileName.Refresh()
         ProgressBar1.Value = e.ProgressPercentage
     End Sub
+    Private Sub DownloadCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
+        boolDownloadFailed = (e.Error IsNot Nothing OrElse e.Cancelled)
+        boolDownloadDone = True
+    End Sub
     Private Sub btnUpgrade_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpgrade.Click
         Try
             downloadAndRun()
@@ -333,9 +339,10 @@ Public Class valTutInstaller
                 strFilePath = strFilePath.Replace("\\", "\")
                 strURL = valTutExePath & strFileVers
                 strURL = strGARRERIAPath & strURL.Replace("//", "/")
-                lblFileName.Tag = "File " & intDownloadCount & " of " & iniFile.GetUpperBound(0).ToString
+                lblFileName.Tag = "File " & (intDownloadCount + 1) & " of " & iniFile.Length.ToString
                 lblFileName.Refresh()
                 boolDoIt = True
+                boolDownloadFailed = False
                 If File.Exists(strFilePath) Then
                     Try
                         webReq = HttpWebRequest.Create(New Uri(strURL))
@@ -369,9 +376,11 @@ Public Class valTutInstaller
                         objWebClient.Proxy = myProxy
                     End If
                     AddHandler objWebClient.DownloadProgressChanged, AddressOf DownloadProgress
+                    AddHandler objWebClient.DownloadFileCompleted, AddressOf DownloadCompleted
                     Try
+                        boolDownloadDone = False
                         objWebClient.DownloadFileAsync(New Uri(strURL), strFilePath)
-                        While objWebClient.IsBusy
+                        While objWebClient.IsBusy OrElse Not boolDownloadDone
                             Application.DoEvents()
                             If boolStop Then
                                 objWebClient.CancelAsync()
@@ -384,11 +393,14 @@ Public Class valTutInstaller
                                 Exit Sub
                             End If
                         End While
+                        If boolDownloadFailed Then MsgBox("Unable to download : " & strFilePath & ".  If the program does not launch, please go to www.mirror-server.example or www.primary-server.example", MsgBoxStyle.Information)
                     Catch ex As Net.WebException
                         MsgBox("Unable to download : " & strFilePath & ".  If the program does not launch, please go to www.mirror-server.example or www.primary-server.example", MsgBoxStyle.Information)
+                    Finally
+                        objWebClient.Dispose()
                     End Try
                 End If
-                If strFileVers = exeName Then boolExeDownloaded = True
+                If strFileVers = exeName AndAlso Not boolDownloadFailed Then boolExeDownloaded = True
 
             Next
             lblStatus.Text = "Executing application.."

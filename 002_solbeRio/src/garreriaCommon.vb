@@ -330,7 +330,9 @@ Public Module garreriaCommon
         Try
             Dim n As Integer = strTarget.LastIndexOfAny({"\"c, "/"c})
             If n > 0 Then Directory.CreateDirectory(strTarget.Substring(0, n))
-            newWebClient(proxy, webProxy).DownloadFile(url, strTarget)
+            Using wc As WebClient = newWebClient(proxy, webProxy)
+                wc.DownloadFile(url, strTarget)
+            End Using
             Return True
         Catch ex As Exception
             Try
@@ -345,9 +347,10 @@ Public Module garreriaCommon
     ''' The text at url; a failed download reaches the caller.
     ''' </summary>
     Public Function downloadTextFile(ByVal url As String, ByVal proxy As WebProxy, ByVal webProxy As IWebProxy) As String
-        Dim wc As WebClient = newWebClient(proxy, webProxy)
-        wc.Encoding = System.Text.Encoding.UTF8
-        Return wc.DownloadString(url)
+        Using wc As WebClient = newWebClient(proxy, webProxy)
+            wc.Encoding = System.Text.Encoding.UTF8
+            Return wc.DownloadString(url)
+        End Using
     End Function
 
     ''' <summary>

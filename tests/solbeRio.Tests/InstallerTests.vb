@@ -52,7 +52,7 @@ Public Class InstallerTests
         Using t As New Timer With {.Interval = 200}
             AddHandler t.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso Not seen.Contains(x)).ToList
-                                       texts.Add(String.Join(Environment.NewLine, {f.Text}.Concat(f.Controls.Cast(Of Control).Select(Function(c) c.Text))))
+                                       texts.Add(String.Join(Environment.NewLine, {f.Text, messageText(f)}.Concat(f.Controls.Cast(Of Control).Select(Function(c) c.Text))))
                                        f.Close()
                                    Next
                                End Sub
@@ -60,6 +60,11 @@ Public Class InstallerTests
             act()
         End Using
         Return texts
+    End Function
+
+    ''' <summary>Mono's message box draws its text and keeps it in msgbox_text; Nothing for other windows.</summary>
+    Private Shared Function messageText(ByVal f As Form) As String
+        Return CStr(f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(f))
     End Function
 
     ''' <summary>Ends the programs started from a folder of that name; True when there was one.</summary>
@@ -99,6 +104,12 @@ Public Class InstallerTests
             Next
             Assert.Equal(File.ReadAllText(exeDir & "solbeRio.exe.config"), File.ReadAllText(temp & "solbeRio.exe.config"))
             Assert.True(started)
+            ' A download that fails, here because a folder holds the program's name, is reported and
+            ' nothing is started.
+            File.Delete(temp & "solbeRio.exe")
+            Directory.CreateDirectory(temp & "solbeRio.exe")
+            Assert.Single(dialogsDuring(Sub() inst.btnUpgrade.PerformClick()), Function(t) t.Contains("Unable to download : " & temp & "solbeRio.exe"))
+            Assert.False(endProgramsFrom(folder))
         End Using
     End Sub
 
