@@ -18,7 +18,7 @@ Public Class clsCrypto
             loDESProv.Key = loHashMD5.ComputeHash(ASCIIEncoding.ASCII.GetBytes(lsSecretKey))
             loDESProv.IV = lbtVector
 
-            Dim sOutput As String = System.Text.Encoding.ASCII.GetString(loDESProv.CreateDecryptor.TransformFinalBlock(lbtDeCryp, 0, lbtDeCryp.Length))
+            Dim sOutput As String = System.Text.Encoding.UTF8.GetString(loDESProv.CreateDecryptor.TransformFinalBlock(lbtDeCryp, 0, lbtDeCryp.Length))
             Return sOutput
         Catch ex As Exception
             Throw ex
@@ -47,7 +47,7 @@ Public Class clsCrypto
 
         Try
             ' Convert in byte array 
-            lbtByteInput = ASCIIEncoding.ASCII.GetBytes(sInputVal)
+            lbtByteInput = System.Text.Encoding.UTF8.GetBytes(sInputVal)
             ' Generasi la key di ase a la sSecretKey 
             loDESProv.Key = loHashMD5.ComputeHash(ASCIIEncoding.ASCII.GetBytes(lsSecretKey))
             loDESProv.IV = lbtVector
