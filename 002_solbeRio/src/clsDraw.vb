@@ -58,6 +58,7 @@ Public Class clsDraw
 
         br = New LinearGradientBrush(New Rectangle(0, 0, pBox.Width, pBox.Height), pBox.BackColor, getDarkColor(pBox.BackColor, 75), LinearGradientMode.ForwardDiagonal)
         g.FillRectangle(br, New Rectangle(0, 0, pBox.Width, pBox.Height))
+        br.Dispose()
 
         Dim j As Integer
         tX = 0 : tY = 0
@@ -69,7 +70,9 @@ Public Class clsDraw
             For i = 1 To nPiePoints
                 p = pieData(i) / tSum
                 tY = 360 * p
-                g.FillPie(New HatchBrush(HatchStyle.Percent50, pieColor(i)), rctB, tX, tY)
+                Using hb As New HatchBrush(HatchStyle.Percent50, pieColor(i))
+                    g.FillPie(hb, rctB, tX, tY)
+                End Using
                 tX += tY
             Next
         Next
@@ -86,9 +89,12 @@ Public Class clsDraw
                 cString = pieKey(i) & " : " & FormatNumber(pieData(i) * 100 / tSum, 4, TriState.True, TriState.True, TriState.True) & "%"
                 pieClickData.Add(cKey, cString)
             End If
-            g.FillPie(New SolidBrush(pieColor(i)), rctB, tX, tY)
+            Using sb As New SolidBrush(pieColor(i))
+                g.FillPie(sb, rctB, tX, tY)
+            End Using
             tX += tY
         Next
+        g.Dispose()
         pBox.Image = bm
     End Sub
     
@@ -141,6 +147,7 @@ Public Class clsDraw
         For h = 50 To bm.Height Step 50
             p2 = New Pen(Color.LightGray)
             g.DrawLine(p2, 0, h, bm.Width, h)
+            p2.Dispose()
         Next
 
         Dim prevX, curX, prevY, curY As Single
@@ -168,6 +175,7 @@ Public Class clsDraw
                 prevX = curX
                 prevY = curY
             Next
+            p1.Dispose()
         Next
 
         pBox.Image = bm
@@ -296,6 +304,7 @@ Public Class clsDraw
         ' Returns to pixel units so the frame is not scaled with the bars.
         g.ResetTransform()
         g.DrawRectangle(Pens.Black, 0, 0, bm.Width - 1, bm.Height - 1)
+        g.Dispose()
         pBox.Image = bm
     End Sub
 
@@ -382,6 +391,7 @@ Public Class clsDraw
             g.DrawLine(plt, sx, sy, nx, ny)
             sx = nx : sy = ny
         Next
+        plt.Dispose()
 
         pBox.Image = bm
         g.Dispose()
@@ -413,6 +423,8 @@ Public Class clsDraw
             brsh.Color = clr
             g.FillEllipse(brsh, sx - 3, sy - 3, 6, 6)
         Next
+        brsh.Dispose()
+        plt.Dispose()
 
         pBox.Image = bm
         g.Dispose()
@@ -457,6 +469,7 @@ Public Class clsDraw
             For j = 20 To bm.Height Step 20
                 g.DrawLine(p2, 0, j, bm.Width, j)
             Next
+            p2.Dispose()
         End If
 
         delX = bm.Width / (iEnd - iStart + 1)
@@ -470,6 +483,7 @@ Public Class clsDraw
             xPrev = xCur
             yPrev = yCur
         Next
+        plt.Dispose()
 
         pBox.Image = bm
         g.Dispose()
