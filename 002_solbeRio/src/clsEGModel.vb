@@ -208,7 +208,7 @@ Public Class clsEGModel
         pe = pe / (100 * (myEG_CEPS1 / myEG_CEPS - 1))
         output(5) = FormatNumber(pe / 100, 4)
         pe = xPrice / myEG_CEPS1
-        output(6) = FormatNumber(pe / 100, 4)
+        output(6) = FormatNumber(pe, 4)
         pe = pe / (100 * (myEG_CEPS2 / myEG_CEPS1 - 1))
         output(7) = FormatNumber(pe / 100, 4)
 

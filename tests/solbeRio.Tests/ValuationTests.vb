@@ -209,6 +209,16 @@ Public Class ValuationTests
     End Sub
 
     <Fact>
+    Public Sub EarningsGrowthModelShowsTrailingAndLeadingPERatios()
+        Dim f As frmValuation = workspace(stock("ABC", "Market Price=40", "Comprehensive Income=1.6", "Comprehensive Income 1=2", "Comprehensive Income 2=2.4", _
+            "Years in Stage 1=3", "Stage 1 Growth Rate=0.1", "Stage 2 Growth Rate=0.04", "Stage 1 Discount Rate=0.1", "Stage 2 Discount Rate=0.1"))
+        calculate(f, cmEGModel, "1", "1")
+        ' Price over comprehensive income: 40 / 1.6 = 25 trailing, 40 / 2 = 20 leading.
+        Assert.Equal(25.0, CDbl(cell(f.DataGridView1, "P/E Ratio")), 3)
+        Assert.Equal(20.0, CDbl(cell(f.DataGridView1, "Leading P/E Ratio")), 3)
+    End Sub
+
+    <Fact>
     Public Sub OptionModelsUseBlackScholes()
         ' Merton: equity is a call on assets 100 (vol 0.25) struck at debt 80, 5 years, rf 0.03:
         ' 37.993, with N(d1) = 0.8282 giving equity volatility 0.25 x 0.8282 x 100 / 35.
