@@ -26,7 +26,7 @@ Public Class clsGARRERIAExcel
             xlApp.Visible = True
 
             nBooks += 1
-            ReDim wBooks(nBooks)
+            ReDim Preserve wBooks(nBooks)
             xlApp.Visible = True
             wBooks(nBooks) = xlApp.Workbooks.Open(filePath)
 
@@ -488,10 +488,17 @@ Public Class clsGARRERIAExcel
 
             End If
             ' An empty address reads the whole used range.
+            Dim v As Object
             If strExcelRange = "" Then
-                mtrx = objExcelSheet.UsedRange.Value
+                v = objExcelSheet.UsedRange.Value
             Else
-                mtrx = objExcelSheet.Range(strExcelRange).Value
+                v = objExcelSheet.Range(strExcelRange).Value
+            End If
+            If TypeOf v Is Object(,) Then
+                mtrx = CType(v, Object(,))
+            Else
+                mtrx = CType(Array.CreateInstance(GetType(Object), New Integer() {1, 1}, New Integer() {1, 1}), Object(,))
+                mtrx(1, 1) = v
             End If
 
         Catch ex As Exception
@@ -595,7 +602,7 @@ Public Class clsGARRERIAExcel
     ''' <remarks></remarks>
     Public Function getExlLastRow(ByVal exlSheet As Excel.Worksheet, ByVal strCol As String) As Integer
         If strCol = "" Then
-            Return exlSheet.UsedRange.Rows.Top + exlSheet.UsedRange.Rows.Count
+            Return exlSheet.UsedRange.Row + exlSheet.UsedRange.Rows.Count - 1
         End If
         ' The search starts at row 65000 and goes up, so data below that row is not found.
         Return exlSheet.Range(strCol + "65000").End(Excel.XlDirection.xlUp).Row
@@ -608,7 +615,7 @@ Public Class clsGARRERIAExcel
     ''' <remarks></remarks>
     Public Function getExlLastCol(ByVal exlSheet As Excel.Worksheet) As String
         Dim intCol As Integer
-        intCol = exlSheet.UsedRange.Columns.Top + exlSheet.UsedRange.Columns.Count
+        intCol = exlSheet.UsedRange.Column + exlSheet.UsedRange.Columns.Count - 1
         If intCol > 26 Then
             ' Int truncates the positive quotient, so this matches integer division. For example,
             ' 53 gives "BA".
