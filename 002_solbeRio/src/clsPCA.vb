@@ -17,7 +17,7 @@ Public Class clsPCA
     Public cCovariances As Integer = 0
     Public cCorrelations As Integer = 1
   
-    Public Sub getIntensity(ByVal x() As Single, ByVal iFactor As Integer)
+    Public Sub getIntensity(ByRef x() As Single, ByVal iFactor As Integer)
 
         Dim prevVals(nAssets) As Single
 
@@ -98,8 +98,8 @@ Public Class clsPCA
     End Function
 
     ''' <summary>
-    ''' TotVar is the sum of the per-asset variances. With the covariance matrix this is its trace,
-    ''' so the proportions over all factors add to 1. Returns 0 while TotVar is 0.
+    ''' TotVar is the trace of the matrix: the sum of the per-asset variances for covariances, the
+    ''' asset count for correlations, so the proportions over all factors add to 1. Returns 0 while TotVar is 0.
     ''' </summary>
     Public Function GetProportion(ByVal iFactor As Integer) As Single
 
@@ -395,7 +395,7 @@ Public Class clsPCA
 
     ''' <summary>
     ''' Population statistics divide by n. Example: series {1, 3} and {2, 6} give means 2 and 4,
-    ''' variances 1 and 4 (TotVar 5), covariance 2, correlation 2 / (1 · 2) = 1.
+    ''' variances 1 and 4, covariance 2, correlation 2 / (1 · 2) = 1. TotVar ends as the trace, M (2 here).
     ''' </summary>
     Private Sub CorMat(ByVal n As Integer, ByVal M As Integer, ByVal zData(,) As Single)
 
@@ -466,6 +466,7 @@ Public Class clsPCA
         Next j
 
         mtrx(M, M) = 1
+        TotVar = M
 
     End Sub
 
