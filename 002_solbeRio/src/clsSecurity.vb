@@ -379,7 +379,7 @@ Public Class clsROEDupontBurden
             setGrid("Tax Burden (CO)", FormatNumber(taxBurden_CO, 4), grd, calcColor)
         Else
             taxBurden_CO = 0
-            setGrid("Tax Burden", "N/A", grd, calcColor)
+            setGrid("Tax Burden (CO)", "N/A", grd, calcColor)
         End If
 
         ' Interest Burden

@@ -147,6 +147,11 @@ Public Class ValuationTests
         Dim pct As Func(Of String, Double) = Function(label) CDbl(cell(f.DataGridView1, label))
         Assert.Equal(pct("Current Assets"), pct("Cash & Cash Equivalents") + pct("Inventory") + pct("Receivables") + pct("Other Current Assets"), 3)
         Assert.Equal(100.0, pct("Current Assets") + pct("Non Current Assets"), 3)
+        ' DuPont: once EBT (EBIT 5 less interest) is 0, the tax burden row shows N/A.
+        calculate(f, cmRatio_ROEDupontBurden)
+        security("ABC").setField1("ABC=Interest Expense=5".Split("="c))
+        calculate(f, cmRatio_ROEDupontBurden)
+        Assert.Equal("N/A", cell(f.DataGridView1, "Tax Burden (CO)"))
     End Sub
 
     <Fact>
