@@ -60,7 +60,8 @@ Public Class frmOpCalc
             ioptModule.initialize(100)
             oPrice = ioptModule.price
             lblPrice.Text = "Calc Option Price: " & FormatNumber(oPrice, 4)
-            ' When the market price is missing or not above zero, impVol keeps its previous value.
+            ' When the market price is missing or not above zero, impVol is reset to 0.
+            impVol = 0
             If Not Single.TryParse(txtOptionPrice.Text, mktPrice) Then
                 setlabeltext(lblImpVol, "Imp Vol N/A, check market option price", Color.Orange, Color.Navy)
             ElseIf mktPrice <= 0 Then

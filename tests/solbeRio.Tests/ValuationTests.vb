@@ -201,6 +201,11 @@ Public Class ValuationTests
                 f.txtOptionPrice.Text = price
                 GetType(frmOpCalc).GetMethod("cmdCalculate_Click", flags).Invoke(f, {Nothing, EventArgs.Empty})
                 Assert.Equal(0.3, CDbl(f.lblImpVol.Text.Replace("Implied volatility: ", "")), 2)
+                ' Without a market price there is no implied volatility to copy.
+                f.txtOptionPrice.Text = ""
+                GetType(frmOpCalc).GetMethod("cmdCalculate_Click", flags).Invoke(f, {Nothing, EventArgs.Empty})
+                GetType(frmOpCalc).GetMethod("btnCopyImpVol_Click", flags).Invoke(f, {Nothing, EventArgs.Empty})
+                Assert.Equal(FormatNumber(0, 5), Clipboard.GetText)
             Next
         Next
         ' Black-Scholes European call: 100, 95, 30%, 5%, half a year.
