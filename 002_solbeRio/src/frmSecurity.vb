@@ -153,6 +153,9 @@ Public Class frmSecurity
         currText = Me.Text
         ' Polls the threads instead of joining them, so the title can show the remaining count
         ' while DoEvents keeps the window painting.
+        dg1.Enabled = False
+        btnDeciles.Enabled = False
+        cmbAverage.Enabled = False
         While n > 0
             n = 0
             For Each t As Threading.Thread In thrList
@@ -175,6 +178,9 @@ Public Class frmSecurity
                 Next
             Next
         End With
+        dg1.Enabled = True
+        btnDeciles.Enabled = True
+        cmbAverage.Enabled = True
         ' The title was overwritten with progress text, so it is restored before the form is
         ' shown.
         Me.Text = currText
@@ -964,6 +970,9 @@ Public Class frmSecurity
         Dim n As Integer = thrList.Count
         Dim currText As String
         currText = Me.Text
+        dg1.Enabled = False
+        btnDeciles.Enabled = False
+        cmbAverage.Enabled = False
         While n > 0
             n = 0
             For Each t As Threading.Thread In thrList
@@ -992,6 +1001,9 @@ Public Class frmSecurity
                 Next
             Next
         End With
+        dg1.Enabled = True
+        btnDeciles.Enabled = True
+        cmbAverage.Enabled = True
         Me.Text = currText
         fDecile.Show()
         fDecile.DataGrid1.AutoResizeColumns()
