@@ -26,13 +26,15 @@ Public Class frmSubset
     Dim fSICList As frmSupport
 
     ''' <summary>
-    ''' Closing is cancelled and the form only hidden, so the same instance and its grid state are
+    ''' Closing by the user is cancelled and the form only hidden, so the same instance and its grid state are
     ''' reused next time; closing counts as not accepting.
     ''' </summary>
     Private Sub frmSubset_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         boolAccept = False
-        e.Cancel = True
-        Me.Hide()
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            Me.Hide()
+        End If
     End Sub
     Private Sub frmSubset_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 

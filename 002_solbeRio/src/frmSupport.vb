@@ -26,13 +26,15 @@ Public Class frmSupport
     End Sub
 
     ''' <summary>
-    ''' Cancelling the close keeps this instance alive, so its grid contents and option settings
-    ''' survive the next Show; closing from the title bar never disposes the form.
+    ''' Cancelling a close by the user keeps this instance alive, so its grid contents and option
+    ''' settings survive the next Show; closing from the title bar never disposes the form.
     ''' </summary>
     Private Sub frmSupport_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' don't close, just make not visible
-        e.Cancel = True
-        Me.Hide()
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            Me.Hide()
+        End If
     End Sub
 
     Private Sub ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem2.Click
