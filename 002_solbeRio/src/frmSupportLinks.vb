@@ -19,7 +19,7 @@ Public Class frmSupportLinks
         If contentFilingType = "" Then
             tvm.setLinkFiles(Me.cmbFilingType)
             tvm.setTickerRules()
-        ElseIf filingTypes IsNot Nothing And filingTypes.Count > 0 Then
+        ElseIf filingTypes IsNot Nothing AndAlso filingTypes.Count > 0 Then
             For Each ftype As String In filingTypes.Keys
                 Me.cmbFilingType.Items.Add(ftype)
             Next
@@ -35,7 +35,7 @@ Public Class frmSupportLinks
         'set ticker types
         Me.cmbTickerTypes.Items.Clear()
 
-        If Not tickerRules Is Nothing And tickerRules.Count > 0 Then
+        If Not tickerRules Is Nothing AndAlso tickerRules.Count > 0 Then
             For Each tr As String In tickerRules
                 ' Only rules that mention "ticker" and contain no "#" become selectable ticker
                 ' types.
@@ -269,6 +269,7 @@ Public Class frmSupportLinks
 
             ' Web links are built only after every line is read, because a security's Filing Type
             ' line may come after its ticker lines.
+            If aSecurity.filingType Is Nothing OrElse Not filingTypes.ContainsKey(aSecurity.filingType) Then Continue For
             lines = Split(filingTypes(aSecurity.filingType), Environment.NewLine)
             For j = 0 To lines.GetUpperBound(0)
                 aSecurity.setWebLink(Split(lines(j), "="))
