@@ -236,7 +236,7 @@ Public Class frmUSHistory
             For i = 1 To icount
                 ' Rows past the grid's row count are skipped, so a later series longer than the
                 ' first is cut to the first series' length.
-                If cItem.strDates(i) <> "" And i <= dg1.Rows.Count Then
+                If i <= cItem.strDates.GetUpperBound(0) AndAlso cItem.strDates(i) <> "" AndAlso i <= dg1.Rows.Count Then
                     dg1.Item(cCount, i - 1).Value = FormatNumber(cItem.values(i), 2)
                     If (i >= iStart And i <= iEnd) Then
                         If cItem.values(i) < cScale.yMin Then
@@ -252,8 +252,8 @@ Public Class frmUSHistory
             cCount += 1
         Next strKey
 
-        txtXLeft.Text = cItem.strDates(iStart)
-        txtXRight.Text = cItem.strDates(iEnd)
+        txtXLeft.Text = dg1.Item(0, iStart - 1).Value
+        txtXRight.Text = dg1.Item(0, iEnd - 1).Value
         dg1.AutoResizeColumns()
 
         first = True
@@ -266,8 +266,8 @@ Public Class frmUSHistory
         For Each cItem In cHash.values
             ' first is True only for the first series. All series share one scale built from every
             ' series.
-            Call cDraw.drawLineGraph(pBox, cItem.clr, _
-                cItem.values, cScale, iStart, iEnd, first, 0, 0, 2)
+            If cItem.values.GetUpperBound(0) >= iStart Then Call cDraw.drawLineGraph(pBox, cItem.clr, _
+                cItem.values, cScale, iStart, Math.Min(iEnd, cItem.values.GetUpperBound(0)), first, 0, 0, 2)
             first = False
         Next
 
@@ -324,8 +324,8 @@ Public Class frmUSHistory
 
         Try
             s = cItem.strData
-            ' If strStartDate does not occur, InStr gives 0, Mid raises, and the empty Catch
-            ' leaves both arrays at full size and unfilled.
+            ' If strStartDate does not occur, InStr gives 0, Mid raises, and the Catch reports
+            ' the error and leaves both arrays at full size and unfilled.
             icount = InStr(s, cItem.strStartDate)
             s = Mid(s, icount)
             strSep = vbCrLf
@@ -357,6 +357,7 @@ Public Class frmUSHistory
             ReDim Preserve cItem.values(icount)
 
         Catch ex As Exception
+            MsgBox("Error: " & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
@@ -447,24 +448,28 @@ Public Class frmUSHistory
     Private Function downloadPage(ByVal strURL As String) As String
         Try
             Dim objWebRequest As WebRequest = WebRequest.Create(strURL)
-            Dim objResponse As WebResponse = objWebRequest.GetResponse()
-            Dim objStream As Stream = objResponse.GetResponseStream()
-            Dim objReader As New StreamReader(objStream, System.Text.Encoding.UTF8)
-            Dim strWebPage As String = objReader.ReadToEnd()
+            Using objResponse As WebResponse = objWebRequest.GetResponse()
+                Dim objStream As Stream = objResponse.GetResponseStream()
+                Using objReader As New StreamReader(objStream, System.Text.Encoding.UTF8)
+                    Dim strWebPage As String = objReader.ReadToEnd()
 
-            Return strWebPage
+                    Return strWebPage
+                End Using
+            End Using
         Catch ex As Exception
             Return ""
         End Try
     End Function
 
     ''' <summary>
-    ''' Closing only hides the form. The instance and every series downloaded into its hash lists
+    ''' Closing by the user only hides the form. The instance and every series downloaded into its hash lists
     ''' survive, and the form can be shown again without downloading again.
     ''' </summary>
     Private Sub frmUSHistory_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        e.Cancel = True
-        Me.Hide()
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            Me.Hide()
+        End If
     End Sub
 
     Private Sub resizeMe()
@@ -558,8 +563,9 @@ Public Class frmUSHistory
                 Call lblStatus.Refresh()
 
                 cItem.strData = downloadPage(strURL)
+                If cItem.strData = "" Then Return False
                 Call parseCMTData(cItem)
-                ' The item is marked as loaded even when the download came back empty, so it is
+                ' Once the download returns text, the item is marked as loaded, so it is
                 ' not fetched again while the form lives.
                 cItem.boolHaveData = True
                 Return True
@@ -1103,7 +1109,7 @@ Public Class frmUSHistory
             lblStatus.Text = cmbDataType.Text & " : " & cmbDataItems.Text
             lblStatus.BackColor = c
         Catch ex As Exception
-
+            MsgBox("Error: " & ex.Message, MsgBoxStyle.Critical)
         End Try
 
         ' The tag becomes the Excel sheet name on export. The Stat_ and PCA_ prefixes used
@@ -1333,6 +1339,7 @@ Public Class frmUSHistory
             ' degrees of freedom.
             ToolTip1.SetToolTip(dg1, "Properties of monthly returns.  The excess kurtosis and the unbiased estimate of skewness are shown.  The critical values for the JB statistic are 5.99 (95%) and 9.21 (99%)")
         Catch ex As Exception
+            MsgBox("Error: " & ex.Message, MsgBoxStyle.Critical)
         End Try
 
         dg1.Tag = "Stat_" & cmbDataType.Text & "_" & cmbDataItems.Text

@@ -302,6 +302,15 @@ Public Class DataTests
             Assert.Equal(0.1688, CDbl(h.dg1(2, 0).Value), 3)
             h.btnPCA.PerformClick()
             Assert.Equal("PCA_Historical Corporate Bond Yields", h.dg1.Tag)
+            ' A later series shorter than the first is drawn as far as it goes.
+            Dim baa As itemData = CType(GetType(frmUSHistory).GetField("CorpYieldNames", flags).GetValue(h), clsGARRERIAHashList).item("BAA Yield")
+            ReDim Preserve baa.values(100), baa.strDates(100)
+            h.cmbDataItems.SelectedItem = "AAA Yield"
+            h.cmdPlotData.PerformClick()
+            h.cmbDataItems.SelectedItem = "All"
+            h.cmbEnd.SelectedIndex = h.cmbEnd.Items.Count - 1
+            h.cmdPlotData.PerformClick()
+            Assert.Equal({"Historical Corporate Bond Yields : All", "6/30/2026"}, {h.lblStatus.Text, h.txtXRight.Text})
 
             Clipboard.SetText("Date" & vbTab & "Mine" & vbTab & "Theirs" & Environment.NewLine &
                               "3/31/2020" & vbTab & "3" & vbTab & "30" & Environment.NewLine &
@@ -389,7 +398,7 @@ Public Class DataTests
             Assert.Equal({5.41F, 5.5F}, item.values.Skip(1).ToArray)
 
             item.strData = "Series X" & vbLf & "1/31/2001,5.41" & vbLf
-            run(h, "parseCMTData", item)
+            answering(Sub() run(h, "parseCMTData", item), press("OK"))
             Assert.True(item.strDates.All(Function(d) d Is Nothing))
         End Using
     End Sub
