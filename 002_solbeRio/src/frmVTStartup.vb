@@ -2,10 +2,12 @@ Imports Microsoft.Office.Interop
 Public Class frmVTStartup
 
     ''' <summary>
-    ''' End stops the whole process, including any hidden viewer or valuation window, and skips the
-    ''' spreadsheet cleanup that only the exit icon runs.
+    ''' End stops the whole process, including any hidden viewer or valuation window, so the
+    ''' spreadsheet cleanup runs first, as it does for the exit icon.
     ''' </summary>
     Private Sub frmVTStartup_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        '--try to clean up first
+        cleanExcelInstances()
         End
     End Sub
 
