@@ -172,9 +172,9 @@ Partial Public Class frmValuation
         strb.Append(Chr(9))
         strb.Append("Sector")
         strb.Append(Chr(9))
-        strb.Append("SIC Code")
-        strb.Append(Chr(9))
         strb.Append("Industry")
+        strb.Append(Chr(9))
+        strb.Append("SIC Code")
         strb.append(chr(9))
         ' Each name is followed by a tab, so the copied line ends with a tab.
         Dim arr As ArrayList = sec.getFieldList

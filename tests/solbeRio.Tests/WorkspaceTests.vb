@@ -306,7 +306,7 @@ Public Class WorkspaceTests
         Assert.Equal(vbTab & "Stock A" & vbTab & "Value" & vbTab & "Raw Value", clipLines(0))
         Assert.Contains(vbTab & "Calculated Value" & vbTab & "20.60000" & vbTab, clipLines)
         click(v.CopyFieldNamesToolStripMenuItem)
-        Assert.StartsWith("Stock Name" & vbTab & "Sector" & vbTab & "SIC Code" & vbTab & "Industry" & vbTab & "Market Price" & vbTab, Clipboard.GetText)
+        Assert.StartsWith("Stock Name" & vbTab & "Sector" & vbTab & "Industry" & vbTab & "SIC Code" & vbTab & "Market Price" & vbTab, Clipboard.GetText)
         security("Stock B").stockSelected = "False"
         click(v.CopyStocKNamesToolStripMenuItem)
         Assert.Equal(security.Keys, clipLines)
