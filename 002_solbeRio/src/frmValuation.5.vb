@@ -11,6 +11,7 @@ Partial Public Class frmValuation
     Inherits System.Windows.Forms.Form
 
     Private boolMarketUpdateOnly As Boolean
+    Private boolDownloadFailed As Boolean
 
     Private Sub btnExportExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExportExcel.Click
         Dim xlSheet As Excel.Worksheet
@@ -349,7 +350,11 @@ Partial Public Class frmValuation
                     If lenLocal = lenServer Then
                         Dim strData As String
                         strData = readFile(strFile)
-                        processDataContents(strData)
+                        If boolMarketUpdateOnly Then
+                            updateMarketData(strData)
+                        Else
+                            processDataContents(strData)
+                        End If
                         autoSizeComboBox(cmbSecurity)
                         initializeLists()
 
@@ -374,6 +379,7 @@ Partial Public Class frmValuation
             downloadGARRERIADataAsync(strGARRERIAPath & stV & strFileName, lbl)
         Else
             downloadGARRERIAData(strGARRERIAPath & stV & strFileName, lbl)
+            If boolDownloadFailed Then Exit Sub
             setlabeltext(lbl, "GARRERIA Dataset successfully downloaded", Color.DarkRed, Color.White)
             autoSizeComboBox(cmbSecurity)
             initializeLists()
@@ -429,6 +435,7 @@ Partial Public Class frmValuation
     Private Sub downloadGARRERIAData(ByVal strFileName As String, ByVal lbl As Label)
         Dim wClient As New WebClient
         wClient.Proxy.Credentials = CredentialCache.DefaultCredentials
+        boolDownloadFailed = False
 
         Try
 
@@ -437,10 +444,11 @@ Partial Public Class frmValuation
             Dim strData As String
 
             ' Blocks the UI thread until the whole response is read.
-            Dim reader As New StreamReader(wClient.OpenRead(strFileName))
+            Using reader As New StreamReader(wClient.OpenRead(strFileName))
 
-            strData = reader.ReadToEnd()
-            reader.Close()
+                strData = reader.ReadToEnd()
+                reader.Close()
+            End Using
             ' On the sync path the local copy is written before the data is processed, so a
             ' processing error still leaves the file cached.
             writeStringToFile(strData, tempFilePath & "vt\" & strFileToDownLoad)
@@ -456,6 +464,7 @@ Partial Public Class frmValuation
             End If
 
         Catch ex As Exception
+            boolDownloadFailed = True
             myMsgBox("An error occurred while trying to read the GARRERIA Valuation Dataset file.  Please report the following error to GARRERIA: " & ex.ToString, MsgBoxStyle.Information)
         End Try
 
@@ -504,6 +513,7 @@ Partial Public Class frmValuation
                 boolGARRERIAData = True
             End If
         Catch ex As Exception
+            setlabeltext(lblStatus, "Error occurred while processing the downloaded data", Color.Red, Color.White)
         End Try
     End Sub
 

@@ -421,6 +421,7 @@ Partial Public Class frmValuation
     End Sub
 
     Private Sub downloadDataMenu()
+        boolMarketUpdateOnly = False
         ' Confirmation is asked only when a dataset was downloaded or opened earlier in this
         ' window.
         If boolDownloadedDataset Or boolOpenedDataset Then
