@@ -255,13 +255,16 @@ Partial Public Class frmValuation
     Private Sub ToClipboardToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToClipboardToolStripMenuItem.Click
         Dim g As System.Drawing.Graphics = Nothing
         Dim bit As Bitmap = New Bitmap(Me.Width, Me.Height)
-        g = Graphics.FromImage(bit)
-        ' Location is in screen coordinates for a top-level form, so this copies whatever is
-        ' visible over the window's area, other windows included.
-        g.CopyFromScreen(Me.Location, New Point(0, 0), New Size(Me.Width, Me.Height))
-        Clipboard.Clear()
-        Clipboard.SetImage(bit)
-        g.Dispose()
+        Try
+            g = Graphics.FromImage(bit)
+            ' Location is in screen coordinates for a top-level form, so this copies whatever is
+            ' visible over the window's area, other windows included.
+            g.CopyFromScreen(Me.Location, New Point(0, 0), New Size(Me.Width, Me.Height))
+            Clipboard.Clear()
+            Clipboard.SetImage(bit)
+        Finally
+            If g IsNot Nothing Then g.Dispose()
+        End Try
     End Sub
 
     Private Sub lblPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblPrint.Click
