@@ -45,13 +45,14 @@ Public Class frmViewer
     End Property
 
     ''' <summary>
-    ''' The form is hidden first and, except for child forms, closing is cancelled, so the viewer
-    ''' stays alive and can be shown again. Child forms return before e.Cancel is set, so they
-    ''' really close.
+    ''' The form is hidden first and, except for child forms or a Windows shutdown or application
+    ''' exit, closing is cancelled, so the viewer stays alive and can be shown again. Child forms
+    ''' and those close reasons return before e.Cancel is set, so they really close.
     ''' </summary>
     Private Sub frmViewer_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Me.Hide()
         If _childForm Then Exit Sub
+        If e.CloseReason = CloseReason.WindowsShutDown Or e.CloseReason = CloseReason.ApplicationExitCall Then Exit Sub
         Dim lastVisible As Integer = -1
         ' The loop stops at the first visible entry in vList; that viewer is brought back, and the
         ' startup form is used only when no viewer is visible.
@@ -812,7 +813,7 @@ Public Class frmViewer
     Private Sub transferToCollector()
         If noRSH = True Then Exit Sub
 
-        If Not dg.SelectedRows Is Nothing Then
+        If dg.SelectedCells.Count > 0 Then
             Dim lastRow As New ArrayList
             Dim rowContents(nCollect - 1) As String
             Dim i, i1, i2 As Integer
