@@ -259,6 +259,7 @@ Public Class clsModelDivROE1
 
         ' Dividend = book value × ROE × payout. For example, 20 × 0.15 × 0.40 = 1.20.
         Dim sv As Single = cSecurity.getValue("Book Value of Equity") * myToSingle(cSecurity.getROE) * cSecurity.getValue("Dividend Payout Ratio")
+        cSecurity.setImputedValue("Return on Equity", myToSingle(cSecurity.getROE))
         cSecurity.setImputedValue("Annual Dividend", sv)
 
         setGridDividend("Annual Dividend", cSecurity.getImputedValue("Annual Dividend"), grd, imputedColor)
