@@ -881,10 +881,9 @@ Module modRTCommon
         If strCaseString.ToLower.Contains(strCaseName.ToLower) = False Then Return strSetCases(0)  'if no case name, return first by default
         Dim nMatchCase As Integer
         For nMatchCase = 0 To strSetCases.GetUpperBound(0)
-            ' Only the first segment that contains the name as a substring is examined, and
-            ' segment 0 is tested too. The Exit For below ends the search there. If that segment
-            ' is not an exact match, the default is returned even when a later segment would
-            ' match.
+            ' Each segment that contains the name as a substring is examined in turn, and
+            ' segment 0 is tested too. If a segment is not an exact match, the search moves on
+            ' to the next segment.
             If strSetCases(nMatchCase).ToLower.Contains(strCaseName.ToLower) Then
                 'case is listed
                 Dim nValueIndex As Integer = strSetCases(nMatchCase).IndexOf("=")
@@ -903,7 +902,7 @@ Module modRTCommon
                         If strSubSetCase(nSubCase).ToLower = strCaseName.ToLower Then
                             'case is listed
                             Return strSetCases(nMatchCase).Substring(nValueIndex + 1)
-                        ElseIf strSubSetCase(nSubCase).ToLower = strCaseName.ToLower & "=" & strSetCases(nMatchCase).Substring(nValueIndex + 1) Then
+                        ElseIf strSubSetCase(nSubCase).ToLower = strCaseName.ToLower & "=" & strSetCases(nMatchCase).Substring(nValueIndex + 1).ToLower Then
                             'First case could be case name itself with specific value
                             Return strSetCases(nMatchCase).Substring(nValueIndex + 1)
                         End If
@@ -911,15 +910,15 @@ Module modRTCommon
                 Else
                     ' For a single-name segment the whole segment must equal name=value. So
                     ' "caseAB=1" does not match "caseA", even though it contains it.
-                    If strSetCases(nMatchCase).ToLower = strCaseName.ToLower & "=" & strSetCases(nMatchCase).Substring(nValueIndex + 1) Then
+                    If strSetCases(nMatchCase).ToLower = strCaseName.ToLower & "=" & strSetCases(nMatchCase).Substring(nValueIndex + 1).ToLower Then
                         'First case could be case name itself with specific value
                         Return strSetCases(nMatchCase).Substring(nValueIndex + 1)
                     End If
                 End If
-                Exit For
+                Continue For
             End If
         Next
-        ' Reached when the examined segment does not have the name in the required form.
+        ' Reached when no segment has the name in the required form.
         Return strSetCases(0)
     End Function
 
@@ -941,7 +940,7 @@ Module modRTCommon
         If strCaseString.ToLower.Contains(strCaseName.ToLower) = False Then Return myToSingle(strSetCases(0))  'if no case name, return first by default
         Dim nMatchCase As Integer
         For nMatchCase = 0 To strSetCases.GetUpperBound(0)
-            ' As in getStrByCase, only the first segment containing the name is checked.
+            ' As in getStrByCase, each segment containing the name is checked in turn.
             If strSetCases(nMatchCase).ToLower.Contains(strCaseName.ToLower) Then
                 'case is listed
                 Dim nValueIndex As Integer = strSetCases(nMatchCase).IndexOf("=")
@@ -957,18 +956,18 @@ Module modRTCommon
                         If strSubSetCase(nSubCase).ToLower = strCaseName.ToLower Then
                             'case is listed
                             Return myToSingle(strSetCases(nMatchCase).Substring(nValueIndex + 1))
-                        ElseIf strSubSetCase(nSubCase).ToLower = strCaseName.ToLower & "=" & strSetCases(nMatchCase).Substring(nValueIndex + 1) Then
+                        ElseIf strSubSetCase(nSubCase).ToLower = strCaseName.ToLower & "=" & strSetCases(nMatchCase).Substring(nValueIndex + 1).ToLower Then
                             'First case could be case name itself with specific value
                             Return myToSingle(strSetCases(nMatchCase).Substring(nValueIndex + 1))
                         End If
                     Next
                 Else
-                    If strSetCases(nMatchCase).ToLower = strCaseName.ToLower & "=" & strSetCases(nMatchCase).Substring(nValueIndex + 1) Then
+                    If strSetCases(nMatchCase).ToLower = strCaseName.ToLower & "=" & strSetCases(nMatchCase).Substring(nValueIndex + 1).ToLower Then
                         'First case could be case name itself with specific value
                         Return myToSingle(strSetCases(nMatchCase).Substring(nValueIndex + 1))
                     End If
                 End If
-                Exit For
+                Continue For
             End If
         Next
         ' Default: segment 0 is converted. For example, "0.05/caseA=0.07" with an unknown case
