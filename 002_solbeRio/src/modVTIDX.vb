@@ -292,6 +292,7 @@ Public Class clsSettings
                 Next
 
             End If
+            Return True
         Catch ex As Exception
         End Try
     End Function
@@ -324,7 +325,7 @@ Public Class clsGrdData
 
     Public Sub showGrid()
         dg.Rows.Clear()
-        dg.Rows.Add(rows.Count)
+        If rows.Count > 0 Then dg.Rows.Add(rows.Count)
         For i As Integer = 0 To rows.Count - 1
             For j As Integer = 0 To 2
                 dg.Item(j, i).Value = rows(i).cells(j).value
@@ -412,6 +413,7 @@ Public Class clsSECBook
             Return False
         End If
         processTxtvt(lbl)
+        If txtvtContents = "" Then Return False
         Return True
     End Function
     Private Sub processTxtvt(ByVal lbl As Label)
