@@ -88,10 +88,16 @@ Public Class newBarGraph
             g.FillRectangle(rightGradient, rightRect)
             Dim pn As New Pen(garreriaCommon.getDarkColor(thisSlice.clr, 1), 1)
             g.DrawRectangle(pn, rect)
+            frontGradient.Dispose()
+            rightGradient.Dispose()
+            pn.Dispose()
             x = x + interval + cellSpacing
             idx = idx + 1
         Next
+        Dim oldImage As Image = pBox.Image
         pBox.Image = bmp
+        If oldImage IsNot Nothing Then oldImage.Dispose()
+        g.Dispose()
         myBackgroundGradient.Dispose()
         Dim result As New PointF
         ' X carries the minimum and Y the maximum. When all values are equal, the minimum returned
@@ -152,6 +158,9 @@ Public Class newBarGraph
 
             Dim pn As New Pen(garreriaCommon.getDarkColor(thisSlice.clr, 1), 1)
             g.DrawRectangle(pn, rect)
+            frontGradient.Dispose()
+            rightGradient.Dispose()
+            pn.Dispose()
             If Not grd Is Nothing Then
                 ' set the cell number as the tag for the row for use later
                 Dim row As New DataGridViewRow
@@ -171,8 +180,11 @@ Public Class newBarGraph
             x = x + interval + cellSpacing
             idx = idx + 1
         Next
+        Dim oldImage As Image = pBox.Image
         pBox.Image = bmp
+        If oldImage IsNot Nothing Then oldImage.Dispose()
         If Not grd Is Nothing Then grd.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
+        g.Dispose()
         myBackColor.Dispose()
     End Sub
 End Class
