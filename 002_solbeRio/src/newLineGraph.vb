@@ -82,8 +82,8 @@ Public Class newLineGraph
         ' draw time. Each value becomes its change relative to the first row, so a base of 200 and
         ' a value of 250 give 0.25, and the first row always gives 0.
         If boolCompare Then
-            Dim x1 As Single = myToSingle(dgv.Item(1, 0).Value)
-            Dim x2 As Single = myToSingle(dgv.Item(2, 0).Value)
+            Dim x1 As Single = myToSingle(dgv.Item(col1, 0).Value)
+            Dim x2 As Single = myToSingle(dgv.Item(col2, 0).Value)
             For i As Integer = 0 To nPoints
                 Keys(i) = dgv.Item(keyCol, i).Value
                 ' A zero base leaves that series at the zeros ReDim put in the array, so its line
@@ -138,7 +138,9 @@ Public Class newLineGraph
     Public Function drawOneLineGradient(ByVal pbLineChart As PictureBox, ByVal decPlaces As Integer, ByVal iStart As Integer, ByVal iEnd As Integer, clr1 As Color, clr2 As Color) As PointF
 
         ' The bitmap takes its resolution from the picture box's graphics.
-        bmap = New Bitmap(pbLineChart.Width, pbLineChart.Height, pbLineChart.CreateGraphics)
+        Using pbGraphics As Graphics = pbLineChart.CreateGraphics
+            bmap = New Bitmap(pbLineChart.Width, pbLineChart.Height, pbGraphics)
+        End Using
         g = Graphics.FromImage(bmap)
 
         g.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
@@ -200,7 +202,7 @@ Public Class newLineGraph
         Next
         ' BaseMargin is a field, so the value set here carries into later calls on the same
         ' instance.
-        If BaseMargin <= baseMarginNew + 2 Then
+        If BaseMargin < baseMarginNew Then
             BaseMargin = baseMarginNew + 2
         End If
 
@@ -316,6 +318,7 @@ Public Class newLineGraph
             pthGrBrush.CenterColor = clr1
             pthGrBrush.SurroundColors = colors
             g.FillPolygon(pthGrBrush, points)
+            pthGrBrush.Dispose()
         Next
         ' bmap stays referenced by the picture box after g is disposed, and only the drawing
         ' surface is released.
@@ -332,7 +335,9 @@ Public Class newLineGraph
     ''' </summary>
     Public Function DrawOneLine(ByVal pbLineChart As PictureBox, ByVal grdLabels As DataGridView, ByVal decPlaces As Integer, ByVal boolGrid As Boolean) As PointF
 
-        bmap = New Bitmap(pbLineChart.Width, pbLineChart.Height, pbLineChart.CreateGraphics)
+        Using pbGraphics As Graphics = pbLineChart.CreateGraphics
+            bmap = New Bitmap(pbLineChart.Width, pbLineChart.Height, pbGraphics)
+        End Using
         g = Graphics.FromImage(bmap)
 
         g.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
@@ -391,7 +396,7 @@ Public Class newLineGraph
         Next
         ' BaseMargin is a field, so the value set here carries into later calls on the same
         ' instance.
-        If BaseMargin <= baseMarginNew + 2 Then
+        If BaseMargin < baseMarginNew Then
             BaseMargin = baseMarginNew + 2
         End If
 
@@ -523,7 +528,9 @@ Public Class newLineGraph
     ''' </summary>
     Public Sub DrawTwoLine(ByVal pbLineChart As PictureBox, ByVal grdLabels As DataGridView, ByVal decPlaces As Integer)
 
-        bmap = New Bitmap(pbLineChart.Width, pbLineChart.Height, pbLineChart.CreateGraphics)
+        Using pbGraphics As Graphics = pbLineChart.CreateGraphics
+            bmap = New Bitmap(pbLineChart.Width, pbLineChart.Height, pbGraphics)
+        End Using
         g = Graphics.FromImage(bmap)
 
         g.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
@@ -615,7 +622,7 @@ Public Class newLineGraph
         Next
         ' BaseMargin is a field, so the value set here carries into later calls on the same
         ' instance.
-        If BaseMargin <= baseMarginNew + 2 Then
+        If BaseMargin < baseMarginNew Then
             BaseMargin = baseMarginNew + 2
         End If
 
