@@ -27,7 +27,7 @@ Partial Class valTutInstaller
         Me.ProgressBar1 = New System.Windows.Forms.ProgressBar
         Me.lblFileName = New System.Windows.Forms.Label
         Me.MenuStrip1 = New System.Windows.Forms.MenuStrip
-        Me.chkIEProxy = New System.Windows.Forms.ToolStripMenuItem
+        Me.OptionsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.UseIEProxyToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.HelpToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.AboutToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
@@ -66,20 +66,20 @@ Partial Class valTutInstaller
         '
         'MenuStrip1
         '
-        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.chkIEProxy, Me.HelpToolStripMenuItem})
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.OptionsToolStripMenuItem, Me.HelpToolStripMenuItem})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Size = New System.Drawing.Size(714, 24)
         Me.MenuStrip1.TabIndex = 16
         Me.MenuStrip1.Text = "MenuStrip1"
         '
-        'chkIEProxy
+        'OptionsToolStripMenuItem
         '
-        Me.chkIEProxy.CheckOnClick = True
-        Me.chkIEProxy.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.UseIEProxyToolStripMenuItem})
-        Me.chkIEProxy.Name = "chkIEProxy"
-        Me.chkIEProxy.Size = New System.Drawing.Size(61, 20)
-        Me.chkIEProxy.Text = "&Options"
+        Me.OptionsToolStripMenuItem.CheckOnClick = True
+        Me.OptionsToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.UseIEProxyToolStripMenuItem})
+        Me.OptionsToolStripMenuItem.Name = "OptionsToolStripMenuItem"
+        Me.OptionsToolStripMenuItem.Size = New System.Drawing.Size(61, 20)
+        Me.OptionsToolStripMenuItem.Text = "&Options"
         '
         'UseIEProxyToolStripMenuItem
         '
@@ -169,7 +169,7 @@ Partial Class valTutInstaller
     Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
     Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents chkIEProxy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OptionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents btnStop As System.Windows.Forms.Button
     Friend WithEvents UseIEProxyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents btnRunTut As System.Windows.Forms.Button

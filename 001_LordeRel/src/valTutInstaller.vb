@@ -28,7 +28,7 @@ Public Class valTutInstaller
     Private Declare Auto Function ShowWindow Lib "user32.dll" (ByVal hwnd As IntPtr, ByVal nCmdShow As Int32) As Int64
     Private Declare Function SetForegroundWindow Lib "user32" (ByVal hWnd As IntPtr) As Integer
 
-    Private Sub frmGARRERIAInstaller_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub valTutInstaller_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         lblFileName.Visible = False
         ProgressBar1.Visible = False
         btnStop.Visible = False
@@ -315,15 +315,14 @@ Public Class valTutInstaller
             setlabeltext(lblStatus, "Unable to run upgrade, required file could not be downloaded; please check your internet connection and try again", Color.Red, Color.White)
             Exit Sub
         End If
-        Dim strFileVers As String
+        Dim strFileName As String
         Dim strFilePath As String
         Dim strURL As String
         Dim objWebClient As WebClient
         Dim webReq As HttpWebRequest
         Dim webResp As HttpWebResponse
-        Dim intDownloadSize As Long
-        Dim intFileSize As Long
-        Dim f As FileInfo
+        Dim lngLocalSize As Long
+        Dim lngServerSize As Long
         Dim boolDoIt As Boolean
         Dim intDownloadCount As Integer
 
@@ -331,13 +330,13 @@ Public Class valTutInstaller
         boolExeDownloaded = False
         If Not boolStop Then
             For intDownloadCount = 0 To iniFile.GetUpperBound(0)
-                strFileVers = grabIniElement(iniFile(intDownloadCount))
-                lblStatus.Text = "Checking ... " & strFileVers
+                strFileName = grabIniElement(iniFile(intDownloadCount))
+                lblStatus.Text = "Checking ... " & strFileName
                 lblStatus.Refresh()
-                strFilePath = "\" & IO.Path.GetFileName(strFileVers)
+                strFilePath = "\" & IO.Path.GetFileName(strFileName)
                 strFilePath = strTempPath & strFilePath
                 strFilePath = strFilePath.Replace("\\", "\")
-                strURL = valTutExePath & strFileVers
+                strURL = valTutExePath & strFileName
                 strURL = strGARRERIAPath & strURL.Replace("//", "/")
                 lblFileName.Tag = "File " & (intDownloadCount + 1) & " of " & iniFile.Length.ToString
                 lblFileName.Refresh()
@@ -348,10 +347,9 @@ Public Class valTutInstaller
                         webReq = HttpWebRequest.Create(New Uri(strURL))
                         webReq.Timeout = 1000
                         webResp = webReq.GetResponse
-                        intFileSize = webResp.ContentLength
-                        f = New IO.FileInfo(strFilePath)
-                        intDownloadSize = f.Length
-                        If intDownloadSize = intFileSize Then boolDoIt = False
+                        lngServerSize = webResp.ContentLength
+                        lngLocalSize = New IO.FileInfo(strFilePath).Length
+                        If lngLocalSize = lngServerSize Then boolDoIt = False
                         webResp.Close()
                         webReq = Nothing
                     Catch ex As Exception
@@ -400,7 +398,7 @@ Public Class valTutInstaller
                         objWebClient.Dispose()
                     End Try
                 End If
-                If strFileVers = exeName AndAlso Not boolDownloadFailed Then boolExeDownloaded = True
+                If strFileName = exeName AndAlso Not boolDownloadFailed Then boolExeDownloaded = True
 
             Next
             lblStatus.Text = "Executing application.."
