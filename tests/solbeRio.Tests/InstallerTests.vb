@@ -98,12 +98,12 @@ Public Class InstallerTests
     Public Sub DownloadAndRunFetchesEveryFileAndTheConfigAndStartsTheProgram()
         Using inst As valTutInstaller = started()
             Assert.Empty(dialogsDuring(Sub() inst.btnUpgrade.PerformClick()))
-            Dim started As Boolean = endProgramsFrom(folder)
+            Dim programStarted As Boolean = endProgramsFrom(folder)
             For Each name As String In fileList(inst)
                 Assert.Equal(File.ReadAllBytes(exeDir & name), File.ReadAllBytes(temp & name))
             Next
             Assert.Equal(File.ReadAllText(exeDir & "solbeRio.exe.config"), File.ReadAllText(temp & "solbeRio.exe.config"))
-            Assert.True(started)
+            Assert.True(programStarted)
             ' A download that fails, here because a folder holds the program's name, is reported and
             ' nothing is started.
             File.Delete(temp & "solbeRio.exe")
@@ -174,8 +174,7 @@ Public Class InstallerTests
     <Fact>
     Public Sub AboutShowsNameBuildDateAndVersion()
         Using inst As valTutInstaller = started()
-            Dim texts As List(Of String) = dialogsDuring(Sub() inst.AboutToolStripMenuItem.PerformClick())
-            Dim text As String = Assert.Single(texts)
+            Dim text As String = Assert.Single(dialogsDuring(Sub() inst.AboutToolStripMenuItem.PerformClick()))
             Assert.Contains("LordeRel" & Environment.NewLine & "(C) " & Now.Year, text)
             Assert.Matches("Build Date: \d{4}/\d{2}/\d{2} \d{2}:\d{2}:\d{2}", text)
             Assert.Matches("Version: \d+\.\d+", text)

@@ -13,12 +13,12 @@ Public Class ValuationTests
 
     ''' <summary>A stock as a dataset line "name=field=value" sets it.</summary>
     Private Shared Function stock(ByVal name As String, ByVal ParamArray lines() As String) As clsSecurity
-        Dim sb As New clsSecurity
-        sb.secName = name
+        Dim s As New clsSecurity
+        s.secName = name
         For Each l As String In lines
-            sb.setField1((name & "=" & l).Split("="c))
+            s.setField1((name & "=" & l).Split("="c))
         Next
-        Return sb
+        Return s
     End Function
 
     ''' <summary>The workspace as frmValuation_Load leaves it, with the stocks loaded.</summary>
