@@ -32,7 +32,7 @@ Public Class clsAssetTurnOperLev
     End Function
 
     Public Overrides Sub calculate1(ByVal cSecurity As clsSecurity, ByVal grd As clsGrdData)
-        Dim gm, ebit, cm, fc_cogs, fc_sga, fc_oth, ta, tfc, be, dol As Single
+        Dim gm, ebit, cm, fc_cogs, fc_sga, fc_oth, ta, breakEvenSales, be, dol As Single
         Dim vc_cogs, vc_sga, vc_oth As Single
         Dim sales, cogs, sga, oth As Single
         sales = cSecurity.getValue("Sales")
@@ -64,9 +64,9 @@ Public Class clsAssetTurnOperLev
         Call setGrid("Contribution Margin Ratio", FormatNumber(cm / sales, 4), grd, calcColor)
         ' Break-even sales = fixed costs / contribution margin ratio. With sales 1000 and variable
         ' costs 350, CMR is 0.65, and fixed costs 450 / 0.65 = 692.3.
-        tfc = (fc_cogs + fc_sga + fc_oth) / (cm / sales)
-        Call setGrid("B/E Sales Revenue = Total Fixed Costs/CMR", FormatNumber(tfc, 4), grd, calcColor)
-        Call setGrid("B/E Margin", FormatNumber(tfc / sales, 4), grd, calcColor)
+        breakEvenSales = (fc_cogs + fc_sga + fc_oth) / (cm / sales)
+        Call setGrid("B/E Sales Revenue = Total Fixed Costs/CMR", FormatNumber(breakEvenSales, 4), grd, calcColor)
+        Call setGrid("B/E Margin", FormatNumber(breakEvenSales / sales, 4), grd, calcColor)
         ' With EBIT 200, DOL = 650 / 200 = 3.25. Zero sales or EBIT make these Single divisions
         ' give Infinity or NaN.
         Call setGrid("Degree of Operating Leverage", FormatNumber(cm / ebit, 4), grd, calcColor)

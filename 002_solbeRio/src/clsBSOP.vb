@@ -470,15 +470,14 @@ Public ReadOnly Property typeCall() As Int32
         ' price as zero. At that volatility the model price is about the discounted intrinsic
         ' value, so a market price under it has no solution and gives -999.
         Dim newVolDown As Single = 0.00000001
-        Dim oldPrice As Single
-        Dim diffUp As Single
         Dim diffDown As Single
+        Dim diffUp As Single
         Dim newVol As Single
 
         myVolatility = newVolDown
-        oldPrice = price() - myOptionPrice
+        diffDown = price() - myOptionPrice
 
-        If oldPrice > 0 Then
+        If diffDown > 0 Then
             myVolatility = oldVol
             Return -999
         End If
@@ -488,15 +487,15 @@ Public ReadOnly Property typeCall() As Int32
         newVolUp = 1
         myVolatility = newVolUp
         diffUp = price() - myOptionPrice
-        If diffUp * oldPrice > 0 Then
+        If diffUp * diffDown > 0 Then
             newVolUp = 3
             myVolatility = newVolUp
             diffUp = price() - myOptionPrice
-            If diffUp * oldPrice > 0 Then
+            If diffUp * diffDown > 0 Then
                 newVolUp = 5
                 myVolatility = newVolUp
                 diffUp = price() - myOptionPrice
-                If diffUp * oldPrice > 0 Then
+                If diffUp * diffDown > 0 Then
                     myVolatility = oldVol
                     Return -999
                 End If
@@ -515,9 +514,9 @@ Public ReadOnly Property typeCall() As Int32
 
             ' newVolDown stays on the side where the model price is below the market price. From
             ' [1e-8, 5], 20 halvings leave an interval of about 5 / 2^20 ≈ 0.0000048.
-            If oldPrice * myDiff > 0 Then
+            If diffDown * myDiff > 0 Then
                 newVolDown = newVol
-                oldPrice = myDiff
+                diffDown = myDiff
             Else
                 newVolUp = newVol
                 diffUp = myDiff

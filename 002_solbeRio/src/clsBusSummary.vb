@@ -50,7 +50,7 @@ Public Class clsBusSummary
         setGrid("Interest Burden", cSecurity.getInterestBurden, grd, modvaluation.calcColor)
 
         setGrid("Activity Analysis", "", grd, modvaluation.rawColor)
-        setGrid("Degree of Financial Leverage", cSecurity.getDegFinLiv, grd, modvaluation.calcColor)
+        setGrid("Degree of Financial Leverage", cSecurity.getDegFinLev, grd, modvaluation.calcColor)
         setGrid("Degree of Operating Leverage", cSecurity.getDegOperLev, grd, modvaluation.calcColor)
         setGrid("Degree of Total Leverage", cSecurity.getDegTotalLev, grd, modvaluation.calcColor)
 

@@ -37,7 +37,7 @@ Public Class clsFinLevFinLev
     End Function
 
     Public Overrides Sub calculate1(ByVal cSecurity As clsSecurity, ByVal grd As clsGrdData)
-        Dim gm, ebit, cm, fc_cogs, fc_sga, fc_oth, ta, tfc, be, dol, dfl, ie, dtl As Single
+        Dim gm, ebit, cm, fc_cogs, fc_sga, fc_oth, ta, breakEvenSales, be, dol, dfl, ie, dtl As Single
         Dim vc_cogs, vc_sga, vc_oth As Single
         Dim sales, cogs, sga, oth As Single
         sales = cSecurity.getValue("Sales")
@@ -67,9 +67,9 @@ Public Class clsFinLevFinLev
         Call setGrid("Contribution Margin Ratio", FormatNumber(cm / sales, 4), grd, calcColor)
         ' Fixed costs divided by the contribution margin ratio. Zero sales make this division and
         ' the ratios below give Infinity or NaN.
-        tfc = (fc_cogs + fc_sga + fc_oth) / (cm / sales)
-        Call setGrid("B/E Sales Revenue = Total Fixed Costs/CMR", FormatNumber(tfc, 4), grd, calcColor)
-        Call setGrid("B/E Margin", FormatNumber(tfc / sales, 4), grd, calcColor)
+        breakEvenSales = (fc_cogs + fc_sga + fc_oth) / (cm / sales)
+        Call setGrid("B/E Sales Revenue = Total Fixed Costs/CMR", FormatNumber(breakEvenSales, 4), grd, calcColor)
+        Call setGrid("B/E Margin", FormatNumber(breakEvenSales / sales, 4), grd, calcColor)
         ' Uses the first EBIT (sales less all costs), which equals contribution margin less fixed
         ' costs.
         Call setGrid("Degree of Operating Leverage", FormatNumber(cm / ebit, 4), grd, calcColor)

@@ -24,15 +24,15 @@ Public Class clsMerton2
         Dim VOLMKT As Single
         Dim ASSETS As Single
         Dim Fdebt As Single
-        Dim maxiter As Integer
+        Dim iter As Integer
         Dim rf As Single
         Dim PriceMkt As Single
-        Dim maxRange As Single
+        Dim loVol As Single
         Dim midRange As Single
-        Dim minRange As Single
+        Dim hiVol As Single
         Dim assetVol As Single
-        Dim maxFunc As Single
-        Dim minFunc As Single
+        Dim loResidual As Single
+        Dim hiResidual As Single
         Dim midFunc As Single
 
         ASSETS = cSecurity.getValue("Total Assets")
@@ -65,17 +65,16 @@ Public Class clsMerton2
             assetVol = VOLMKT
         Else
             'solving asset vol (w/o dividend yield) numerically via bisection method
-            maxRange = 0.0001
-            ' Despite their names, maxRange starts at the low end 0.0001 and minRange at equity
-            ' volatility. The root of VOLMKT × PriceMkt / ASSETS − BSOP_d1(s) × s is the asset
-            ' volatility s sought.
-            maxFunc = VOLMKT * PriceMkt / ASSETS - solbeRio.BSOP_d1(ASSETS, maxRange, 0, rf, Fdebt, T_Years, 0) * maxRange
+            loVol = 0.0001
+            ' The bracket runs from loVol = 0.0001 up to hiVol = equity volatility. The root of
+            ' VOLMKT × PriceMkt / ASSETS − BSOP_delta(s) × s is the asset volatility s sought.
+            loResidual = VOLMKT * PriceMkt / ASSETS - solbeRio.BSOP_delta(ASSETS, loVol, 0, rf, Fdebt, T_Years, 0) * loVol
 
             'check to see if left and right brackets have different signs.  If not we could not calculate the implied volatility
-            minRange = VOLMKT
-            minFunc = VOLMKT * PriceMkt / ASSETS - solbeRio.BSOP_d1(ASSETS, minRange, 0, rf, Fdebt, T_Years, 0) * minRange
+            hiVol = VOLMKT
+            hiResidual = VOLMKT * PriceMkt / ASSETS - solbeRio.BSOP_delta(ASSETS, hiVol, 0, rf, Fdebt, T_Years, 0) * hiVol
             ' Same sign at both ends means no root is bracketed, so all three outputs are N/A.
-            If maxFunc * minFunc > 0 Then
+            If loResidual * hiResidual > 0 Then
                 Call setGrid("Implied Asset Volatility", "N/A", grd, calcColor)
                 Call setGrid("Calculated Value", "N/A", grd, calcColor)
                 Call setGrid("Implied Expected Return", "N/A", grd, calcColor)
@@ -83,18 +82,18 @@ Public Class clsMerton2
             End If
             ' At most 100 halvings, stopping early once the residual is below 0.0001. If that
             ' never happens, the last midpoint is used anyway.
-            For maxiter = 1 To 100
-                midRange = 0.5 * (maxRange + minRange)
-                midFunc = VOLMKT * PriceMkt / ASSETS - solbeRio.BSOP_d1(ASSETS, midRange, 0, rf, Fdebt, T_Years, 0) * midRange
+            For iter = 1 To 100
+                midRange = 0.5 * (loVol + hiVol)
+                midFunc = VOLMKT * PriceMkt / ASSETS - solbeRio.BSOP_delta(ASSETS, midRange, 0, rf, Fdebt, T_Years, 0) * midRange
                 If System.Math.Abs(midFunc) < 0.0001 Then Exit For
                 ' Replacing the end whose residual shares the midpoint's sign keeps the root
                 ' between the two ends.
-                If maxFunc * midFunc > 0 Then
-                    maxRange = midRange
-                    maxFunc = midFunc
+                If loResidual * midFunc > 0 Then
+                    loVol = midRange
+                    loResidual = midFunc
                 Else
-                    minRange = midRange
-                    minFunc = midFunc
+                    hiVol = midRange
+                    hiResidual = midFunc
                 End If
             Next
             assetVol = midRange
@@ -118,10 +117,10 @@ Public Class clsMerton2
             Call setGrid("Implied Expected Return", 0, grd, calcColor)
         End If
 
-        'calculate the implied volatility of the equity shares (using BSOP_d1)
+        'calculate the implied volatility of the equity shares (using BSOP_delta)
         'first, determine if the market price exists that must be > 0 for calculation
         If PriceMkt > 0 Then
-            d = solbeRio.BSOP_d1(ASSETS, assetVol, 0, rf, Fdebt, T_Years, 0)
+            d = solbeRio.BSOP_delta(ASSETS, assetVol, 0, rf, Fdebt, T_Years, 0)
             ' On the bisection path, a converged residual brings this back to the input equity
             ' volatility, within 0.0001 × ASSETS / PriceMkt.
             VOLMKT = assetVol * d

@@ -61,11 +61,11 @@ Public Class clsMertonModel
             Call setGrid("Implied Expected Return", 0, grd, calcColor)
         End If
 
-        'calculate the implied volatility of the equity shares (using BSOP_d1)
+        'calculate the implied volatility of the equity shares (using BSOP_delta)
         'first, determine if the market price exists that must be > 0 for calculation
         If PriceMkt > 0 Then
-            d = solbeRio.BSOP_d1(ASSETS, Volatil, 0, rf, Fdebt, T_Years, 0)
-            ' Equity volatility is asset volatility times the BSOP_d1 result times assets over
+            d = solbeRio.BSOP_delta(ASSETS, Volatil, 0, rf, Fdebt, T_Years, 0)
+            ' Equity volatility is asset volatility times the BSOP_delta result times assets over
             ' price; for example 0.2 × 0.8 × 500 / 200 = 0.4.
             VOLMKT = Volatil * d * ASSETS / PriceMkt
             'record implied volatility of the equity share price in the grid

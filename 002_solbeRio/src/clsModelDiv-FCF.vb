@@ -13,7 +13,7 @@ Public Class clsModelFCF_INC_TDR1
     ''' <param name="clearGrid">If true, start with a clear grid</param>
     ''' <remarks>Assumes cSecurity.setDetailData has bee called</remarks>
     Public Overrides Sub reCalcDiv(ByVal cSecurity As clsSecurity, ByVal grd As clsGrdData, ByVal clearGrid As Boolean)
-        Dim netIncome As Single
+        Dim grossCashFlow As Single
         Dim freeCashFlow As Single
 
         setGrid("Net Income", cSecurity.getValue("Net Income"), grd, inputColor)
@@ -30,12 +30,12 @@ Public Class clsModelFCF_INC_TDR1
         DR = cSecurity.getValue("Target Debt Ratio")
         setGrid("Target Debt Ratio", DR, grd, inputColor)
 
-        ' netIncome holds the running income-side sum, not reported net income alone.
-        netIncome = cSecurity.getValue("Net Income")
-        netIncome += cSecurity.getValue("Add Depreciation and Amortization") * ((1 - DR))
+        ' grossCashFlow = Net Income + D&A*(1-DR) + Other Adjustments.
+        grossCashFlow = cSecurity.getValue("Net Income")
+        grossCashFlow += cSecurity.getValue("Add Depreciation and Amortization") * ((1 - DR))
         ' Other Adjustments is added in full. Only D&A, capex and working capital are scaled by (1
         ' - DR).
-        netIncome += cSecurity.getValue("Other Adjustments")
+        grossCashFlow += cSecurity.getValue("Other Adjustments")
 
         setGrid("Less Capital Expenditures", cSecurity.getValue("Less Capital Expenditures"), grd, inputColor)
         setGrid("Less Change in Working Capital", cSecurity.getValue("Less Change in Working Capital"), grd, inputColor)
@@ -43,7 +43,7 @@ Public Class clsModelFCF_INC_TDR1
         ' Free cash flow to equity = Net Income + D&A*(1-DR) + Other Adjustments - Capex*(1-DR) -
         ' Change in Working Capital*(1-DR). For example, with DR 0.25: 100 + 20*0.75 + 5 - 40*0.75
         ' - 10*0.75 = 82.5.
-        freeCashFlow = netIncome
+        freeCashFlow = grossCashFlow
         ' The "Less" rows hold positive amounts and are subtracted here.
         freeCashFlow -= cSecurity.getValue("Less Capital Expenditures") * (1 - DR)
         freeCashFlow -= cSecurity.getValue("Less Change in Working Capital") * (1 - DR)

@@ -13,23 +13,23 @@ Public Class clsModelFCF_CF_NOTDR2
 
     Public Overrides Sub reCalcDiv(ByVal cSecurity As clsSecurity, ByVal grd As clsGrdData, ByVal clearGrid As Boolean)
         ' PURPOSE: reCalcDiv 
-        Dim Value1, intAdj As Single
+        Dim derivedFCFE, interestAdj As Single
         setGrid("Cash Flow from Operations", cSecurity.getValue("Cash Flow from Operations"), grd, inputColor)
         setGrid("Less Capital Expenditures", cSecurity.getValue("Less Capital Expenditures"), grd, inputColor)
         setGrid("Interest Expense", cSecurity.getValue("Interest Expense"), grd, inputColor)
         setGrid("Company Tax Rate", cSecurity.getValue("Company Tax Rate"), grd, inputColor)
-        intAdj = cSecurity.getValue("Interest Expense") * (1 - cSecurity.getValue("Company Tax Rate"))
-        setGrid("Interest Adjustment", intAdj, grd, calcColor)
+        interestAdj = cSecurity.getValue("Interest Expense") * (1 - cSecurity.getValue("Company Tax Rate"))
+        setGrid("Interest Adjustment", interestAdj, grd, calcColor)
 
         setGrid("Add Change in Principal Amounts", cSecurity.getValue("Add Change in Principal Amounts"), grd, inputColor)
-        Value1 = cSecurity.getValue("Cash Flow from Operations")
-        If steadyState = True Then secondStageInitValue = Value1 Else secondStageInitValue = 0
+        derivedFCFE = cSecurity.getValue("Cash Flow from Operations")
+        If steadyState = True Then secondStageInitValue = derivedFCFE Else secondStageInitValue = 0
 
-        Value1 = Value1 + cSecurity.getValue("Add Change in Principal Amounts")
-        Value1 = Value1 - cSecurity.getValue("Less Capital Expenditures")
-        Value1 = Value1 + intAdj
-        setGrid("Derived Free Cash Flow to Equity", Value1, grd, imputedColor)
-        Call cSecurity.setImputedValue("Annual Dividend", Value1)
+        derivedFCFE = derivedFCFE + cSecurity.getValue("Add Change in Principal Amounts")
+        derivedFCFE = derivedFCFE - cSecurity.getValue("Less Capital Expenditures")
+        derivedFCFE = derivedFCFE + interestAdj
+        setGrid("Derived Free Cash Flow to Equity", derivedFCFE, grd, imputedColor)
+        Call cSecurity.setImputedValue("Annual Dividend", derivedFCFE)
     End Sub
     Public Overrides Sub reCalcGrowthRate(ByVal cSecurity As clsSecurity, ByVal grd As clsGrdData, ByVal clearGrid As Boolean)
         Call MyBase.reCalcGrowthRate1(cSecurity, grd, clearGrid)

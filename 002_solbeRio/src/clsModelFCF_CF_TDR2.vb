@@ -13,26 +13,26 @@ Public Class clsModelFCF_CF_TDR2
 
     Public Overrides Sub reCalcDiv(ByVal cSecurity As clsSecurity, ByVal grd As clsGrdData, ByVal clearGrid As Boolean)
         ' PURPOSE: reCalcDiv 
-        Dim Value1, TDR, TaxRate, IntExp, IntAdj As Single
+        Dim derivedFCFE, TDR, TaxRate, interestExp, interestAdj As Single
         setGrid("Cash Flow from Operations", cSecurity.getValue("Cash Flow from Operations"), grd, inputColor)
         setGrid("Less Capital Expenditures", cSecurity.getValue("Less Capital Expenditures"), grd, inputColor)
         setGrid("Interest Expense", cSecurity.getValue("Interest Expense"), grd, inputColor)
         setGrid("Company Tax Rate", cSecurity.getValue("Company Tax Rate"), grd, inputColor)
-        IntExp = cSecurity.getValue("Interest Expense")
+        interestExp = cSecurity.getValue("Interest Expense")
         TaxRate = cSecurity.getValue("Company Tax Rate")
-        IntAdj = IntExp * (1 - TaxRate)
-        setGrid("Interest Adjustment", IntAdj, grd, calcColor)
+        interestAdj = interestExp * (1 - TaxRate)
+        setGrid("Interest Adjustment", interestAdj, grd, calcColor)
 
         setGrid("Target Debt Ratio", cSecurity.getValue("Target Debt Ratio"), grd, inputColor)
         TDR = cSecurity.getValue("Target Debt Ratio")
-        Value1 = cSecurity.getValue("Cash Flow from Operations")
-        If steadyState = True Then secondStageInitValue = Value1 Else secondStageInitValue = 0
+        derivedFCFE = cSecurity.getValue("Cash Flow from Operations")
+        If steadyState = True Then secondStageInitValue = derivedFCFE Else secondStageInitValue = 0
 
-        Value1 = Value1 - (cSecurity.getValue("Less Change in Working Capital") * (1 - TDR))
-        Value1 = Value1 - (cSecurity.getValue("Less Capital Expenditures") * (1 - TDR))
-        Value1 = Value1 + IntAdj
-        setGrid("Derived Free Cash Flow to Equity", Value1, grd, imputedColor)
-        Call cSecurity.setImputedValue("Annual Dividend", Value1)
+        derivedFCFE = derivedFCFE - (cSecurity.getValue("Less Change in Working Capital") * (1 - TDR))
+        derivedFCFE = derivedFCFE - (cSecurity.getValue("Less Capital Expenditures") * (1 - TDR))
+        derivedFCFE = derivedFCFE + interestAdj
+        setGrid("Derived Free Cash Flow to Equity", derivedFCFE, grd, imputedColor)
+        Call cSecurity.setImputedValue("Annual Dividend", derivedFCFE)
     End Sub
     Public Overrides Sub reCalcGrowthRate(ByVal cSecurity As clsSecurity, ByVal grd As clsGrdData, ByVal clearGrid As Boolean)
         Call MyBase.reCalcGrowthRate1(cSecurity, grd, clearGrid)

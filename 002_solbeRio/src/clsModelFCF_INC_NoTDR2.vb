@@ -13,21 +13,21 @@ Public Class clsModelFCF_INC_NoTDR2
 
     Public Overrides Sub reCalcDiv(ByVal cSecurity As clsSecurity, ByVal grd As clsGrdData, ByVal clearGrid As Boolean)
         ' PURPOSE: reCalcDiv 
-        Dim Value1, DFCFE As Single
+        Dim grossCashFlow, DFCFE As Single
 
         setGrid("Net Income", cSecurity.getValue("Net Income"), grd, inputColor)
         setGrid("Add Depreciation and Amortization", cSecurity.getValue("Add Depreciation and Amortization"), grd, inputColor)
         setGrid("Other Adjustments", cSecurity.getValue("Other Adjustments"), grd, inputColor)
 
-        Value1 = cSecurity.getValue("Net Income")
-        If steadyState = True Then secondStageInitValue = Value1 Else secondStageInitValue = 0
+        grossCashFlow = cSecurity.getValue("Net Income")
+        If steadyState = True Then secondStageInitValue = grossCashFlow Else secondStageInitValue = 0
 
-        Value1 = Value1 + cSecurity.getValue("Add Depreciation and Amortization") + cSecurity.getValue("Other Adjustments")
-        setGrid("Gross Cash Flow to Equity", Value1, grd, imputedColor)
+        grossCashFlow = grossCashFlow + cSecurity.getValue("Add Depreciation and Amortization") + cSecurity.getValue("Other Adjustments")
+        setGrid("Gross Cash Flow to Equity", grossCashFlow, grd, imputedColor)
         setGrid("Less Capital Expenditures", cSecurity.getValue("Less Capital Expenditures"), grd, inputColor)
         setGrid("Less Change in Working Capital", cSecurity.getValue("Less Change in Working Capital"), grd, inputColor)
         setGrid("Add Change in Principal Amounts", cSecurity.getValue("Add Change in Principal Amounts"), grd, inputColor)
-        DFCFE = Value1 + cSecurity.getValue("Add Change in Principal Amounts")
+        DFCFE = grossCashFlow + cSecurity.getValue("Add Change in Principal Amounts")
         DFCFE = DFCFE - cSecurity.getValue("Less Capital Expenditures")
         DFCFE = DFCFE - cSecurity.getValue("Less Change in Working Capital")
         setGrid("Derived Free Cash Flow to Equity", DFCFE, grd, imputedColor)

@@ -13,7 +13,7 @@ Public Class clsModelFCF_INC_TDR2
 
     Public Overrides Sub reCalcDiv(ByVal cSecurity As clsSecurity, ByVal grd As clsGrdData, ByVal clearGrid As Boolean)
         ' PURPOSE: reCalcDiv 
-        Dim Value1, TDR, DFCFE As Single
+        Dim grossCashFlow, TDR, DFCFE As Single
         setGrid("Net Income", cSecurity.getValue("Net Income"), grd, inputColor)
         setGrid("Add Depreciation and Amortization", cSecurity.getValue("Add Depreciation and Amortization"), grd, inputColor)
         setGrid("Other Adjustments", cSecurity.getValue("Other Adjustments"), grd, inputColor)
@@ -23,15 +23,15 @@ Public Class clsModelFCF_INC_TDR2
         TDR = cSecurity.getValue("Target Debt Ratio")
         setGrid("Target Debt Ratio", TDR, grd, inputColor)
 
-        Value1 = cSecurity.getValue("Net Income")
-        If steadyState = True Then secondStageInitValue = Value1 Else secondStageInitValue = 0
+        grossCashFlow = cSecurity.getValue("Net Income")
+        If steadyState = True Then secondStageInitValue = grossCashFlow Else secondStageInitValue = 0
 
-        Value1 = Value1 + (cSecurity.getValue("Add Depreciation and Amortization") * (1 - TDR))
-        Value1 = Value1 + cSecurity.getValue("Other Adjustments")
+        grossCashFlow = grossCashFlow + (cSecurity.getValue("Add Depreciation and Amortization") * (1 - TDR))
+        grossCashFlow = grossCashFlow + cSecurity.getValue("Other Adjustments")
         setGrid("Less Capital Expenditures", cSecurity.getValue("Less Capital Expenditures"), grd, inputColor)
         setGrid("Less Change in Working Capital", cSecurity.getValue("Less Change in Working Capital"), grd, inputColor)
 
-        DFCFE = Value1 - (cSecurity.getValue("Less Capital Expenditures") * (1 - TDR))
+        DFCFE = grossCashFlow - (cSecurity.getValue("Less Capital Expenditures") * (1 - TDR))
         DFCFE = DFCFE - (cSecurity.getValue("Less Change in Working Capital") * (1 - TDR))
         setGrid("Derived Free Cash Flow to Equity", DFCFE, grd, imputedColor)
         Call cSecurity.setImputedValue("Annual Dividend", DFCFE)

@@ -16,9 +16,9 @@ Public Class clsPBook4
 
     Public Overrides Sub calculate1(ByVal cSecurity As clsSecurity, ByVal grd As clsGrdData)
 
-        Dim EBIT As Single, sales As Single, cgs As Single      'cost of goods sold
+        Dim contribution As Single, sales As Single, cgs As Single      'cost of goods sold
         Dim sgAdmin As Single, ie As Single        'sga
-        Dim other As Single, varCosts As Single
+        Dim other As Single, operatingIncome As Single
         Dim price As Single, equity As Single
         Dim VarCGS As Single     ' variable costs      
         Dim varSGA As Single     ' variable costs
@@ -39,17 +39,17 @@ Public Class clsPBook4
         cgs = cSecurity.getValue("Cost of Goods Sold")
         sgAdmin = cSecurity.getValue("SG&A")
         other = cSecurity.getValue("Other")
-        varCosts = sales - cgs - sgAdmin - other
+        operatingIncome = sales - cgs - sgAdmin - other
         VarCGS = cgs * cSecurity.getValue("% Variable COGS")
         varSGA = sgAdmin * cSecurity.getValue("% Variable SG&A")
         varOther = other * cSecurity.getValue("% Variable Other")
-        ' Here EBIT holds sales less variable costs, the contribution. The EBIT input is not read.
-        EBIT = sales - VarCGS - varSGA - varOther
+        ' contribution = sales less variable costs. The EBIT input is not read.
+        contribution = sales - VarCGS - varSGA - varOther
         FixedCGS = cgs - VarCGS
         FixedSGA = sgAdmin - varSGA
         FixedOther = other - varOther
-        ' varCosts ends as contribution less fixed costs, the operating income used below.
-        varCosts = EBIT - FixedCGS - FixedSGA - FixedOther
+        ' operatingIncome = contribution less fixed costs.
+        operatingIncome = contribution - FixedCGS - FixedSGA - FixedOther
 
         ie = cSecurity.getValue("Interest Expense")
 
@@ -59,7 +59,7 @@ Public Class clsPBook4
         ' DOL is always greater than one when the firm has fixed costs.
         ' % change in EBIT (or any measure of income or cash flow)
         ' accompanying a % change in sales
-        DOL = EBIT / varCosts
+        DOL = contribution / operatingIncome
         ' For example, sales 1000, variable costs 600, fixed costs 250 and interest 50 give
         ' contribution 400 and operating income 150, so DOL = 400 / 150 ≈ 2.67.
         Call setGrid("Degree of Operating Leverage", FormatNumber(DOL, 4), grd, calcColor)
@@ -69,14 +69,14 @@ Public Class clsPBook4
         ' DFL is always greater than one when the firm's EPS varies with
         ' its EBIT, not just its sales. when there is interest
         ' percent change in EPS attributable to a percent change in net profits
-        DFL = varCosts / (varCosts - ie)
+        DFL = operatingIncome / (operatingIncome - ie)
         ' With those numbers DFL = 150 / (150 − 50) = 1.5.
         Call setGrid("Degree of Financial Leverage", FormatNumber(DFL, 4), grd, calcColor)
 
         ' Degree of Total Leverage
         ' DTL > 1
         ' The change in EPS relative to sales == product of  DOL * DFL
-        DTL = EBIT / (varCosts - ie)
+        DTL = contribution / (operatingIncome - ie)
         ' DTL = 400 / 100 = 4.0, equal to DOL × DFL. Zero operating income, or operating income
         ' equal to interest, makes these divisions non-finite.
         Call setGrid("Degree of Total Leverage", FormatNumber(DTL, 4), grd, calcColor)

@@ -25,14 +25,14 @@ Public Class clsPSales
         Dim sgAdmin As Single    'sga
         Dim EBIT As Single
         Dim other As Single
-        Dim varCosts As Single
+        Dim contribution As Single
         Dim varCGS As Single     ' variable costs      
         Dim varSGA As Single     ' variable costs
         Dim varOther As Single   ' variable costs
         Dim FixedCGS As Single   ' fixed costs
         Dim FixedSGA As Single   ' fixed costs
         Dim FixedOther As Single ' fixed costs
-        Dim EXP As Single 'expenses
+        Dim breakEvenSales As Single
 
         sales = cSecurity.getValue("Sales")
         Call setGridRatio("Price/Sales", cSecurity.getValue("Market Price"), sales, grd, calcColor, 1)
@@ -48,25 +48,25 @@ Public Class clsPSales
         varCGS = cgs * cSecurity.getValue("% Variable COGS")
         varSGA = sgAdmin * cSecurity.getValue("% Variable SG&A")
         varOther = other * cSecurity.getValue("% Variable Other")
-        ' varCosts holds sales less variable costs, the contribution, not the costs themselves.
-        varCosts = sales - varCGS - varSGA - varOther
+        ' contribution = sales less variable costs.
+        contribution = sales - varCGS - varSGA - varOther
         FixedCGS = cgs - varCGS
         FixedSGA = sgAdmin - varSGA
         FixedOther = other - varOther
 
         'contribution margin ratio:
-        Call setGrid("Contribution Margin Ratio", FormatNumber(varCosts / sales, 4), grd, calcColor)
+        Call setGrid("Contribution Margin Ratio", FormatNumber(contribution / sales, 4), grd, calcColor)
 
         ' For example, fixed 300, sales 1000 and contribution 400 give CMR 0.4, break-even 750 and
         ' margin of safety 250. Zero sales make these divisions yield Infinity or NaN.
-        EXP = (FixedCGS + FixedSGA + FixedOther) / (varCosts / sales)
+        breakEvenSales = (FixedCGS + FixedSGA + FixedOther) / (contribution / sales)
         ' break even sales revenue for operating
-        Call setGrid("B/E Sales Revenue = Total Fixed Costs/CMR", FormatNumber(EXP, 4), grd, calcColor)
+        Call setGrid("B/E Sales Revenue = Total Fixed Costs/CMR", FormatNumber(breakEvenSales, 4), grd, calcColor)
 
         ' break even sales relative to sales
-        Call setGridRatio("B/E Margin", EXP, sales, grd, calcColor, 1)
+        Call setGridRatio("B/E Margin", breakEvenSales, sales, grd, calcColor, 1)
 
         ' margin of safety
-        Call setGrid("Margin of Safety", FormatNumber(sales - EXP, 4), grd, calcColor)
+        Call setGrid("Margin of Safety", FormatNumber(sales - breakEvenSales, 4), grd, calcColor)
     End Sub
 End Class

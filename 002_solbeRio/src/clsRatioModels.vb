@@ -113,12 +113,12 @@ End Class
 Public Class secFieldItem
 
     ' Large item data 
-    Public currentPSValue As Single ' Current # periods value
+    Public currentPSValue As Single ' Current per-share value
     Public basePSValue As Single ' Base period value
     Public baseRawValue As Single
     Public defaultValue As Single
-    Public imputedValue As Single  ' Denominator value
-    Public isImputed As Single ' =1 if denominator was imputed, =0 otherwise
+    Public imputedValue As Single  ' Imputed model value, set by setImputedValue
+    Public isImputed As Single ' -1 (True) once an imputed value is set, 0 otherwise
     Public rawValue As Single ' For working with raw values
     Public defDenom As String ' Default denominator
     Public baseDefDenom As String

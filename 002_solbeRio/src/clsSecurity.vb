@@ -75,7 +75,7 @@ Public Class clsSecurity
     ''' <summary>
     ''' With no ticker rules, a fixed set of five types is used. Otherwise every rule line that has
     ''' no "#" and mentions "ticker" becomes a type with an empty value. Rules containing "#" are
-    ''' link rules, handled in setTickerRulesSec.
+    ''' link rules, handled in applyTickerRules.
     ''' </summary>
     Private Sub initTickers()
         Dim xField As String
@@ -202,7 +202,7 @@ Public Class clsSecurity
             Dim mktPrice As Single
             Dim bookValueEquity As Single
             mktPrice = getValue("Market Price")
-            bookValueEquity = myToSingle(myValues("Book Value of Equity").currentPSValue)
+            bookValueEquity = myValues("Book Value of Equity").currentPSValue
             If (bookValueEquity <> 0) Then Return FormatNumber(mktPrice / bookValueEquity, 5, vbTrue, vbTrue, vbTrue)
             Return "N/A"
         End Get
@@ -552,12 +552,10 @@ Public Class clsSecurity
         Dim xItem As secFieldItem
         strField = Trim(strSplit(1))
         Single.TryParse(strSplit(2), xValue)
-        strField = Trim(strField)
         If (myValues Is Nothing) Then
             myValues = New Dictionary(Of String, secFieldItem)
             initializeDefaults()
         End If
-        xItem = New secFieldItem
         xItem = New secFieldItem
         xItem.currentPSValue = xValue
         xItem.basePSValue = xValue
@@ -810,7 +808,7 @@ Public Class clsSecurity
             For Each xItem In xLink
                 nCount += 1
                 xNode.Nodes.Add(nCount.ToString, xItem.strItem)
-                xNode.Nodes(nCount.ToString).Tag = setTickerRulesSec(xItem.strDescriptor)
+                xNode.Nodes(nCount.ToString).Tag = applyTickerRules(xItem.strDescriptor)
             Next
             xNode = Nothing
         Next
@@ -828,7 +826,7 @@ Public Class clsSecurity
     ''' lowercased link contains the pattern, so patterns must be written in lowercase. The first
     ''' matching rule replaces the placeholder, and later rules then find nothing to replace.
     ''' </summary>
-    Private Function setTickerRulesSec(ByVal strLink As String) As Object
+    Private Function applyTickerRules(ByVal strLink As String) As Object
         Dim strSplit() As String
         Dim strSplit2() As String
         Dim strRule As String
@@ -1080,7 +1078,7 @@ Public Class clsSecurity
     ''' Degree of financial leverage is EBIT / (EBIT - interest). With the defaults, 52.334 / 49.334
     ''' = 1.06081.
     ''' </summary>
-    Public ReadOnly Property getDegFinLiv() As String
+    Public ReadOnly Property getDegFinLev() As String
         Get
             Dim xInterestExpense As Single
             Dim xEBIT As Single
@@ -1148,23 +1146,23 @@ Public Class clsSecurity
     ''' </summary>
     Public ReadOnly Property getDegOperLev() As String
         Get
-            Dim xEBITDEN As Single, xEBITNUM As Single
+            Dim xEBIT As Single, xContribMargin As Single
             Dim xSales As Single, xCOGS As Single
             Dim xSGA As Single, xOther As Single
             xSales = getValue("Sales")
             xCOGS = getValue("Cost of Goods Sold")
             xSGA = getValue("SG&A")
             xOther = getValue("Other")
-            xEBITDEN = xSales - xCOGS - xSGA - xOther
+            xEBIT = xSales - xCOGS - xSGA - xOther
             Dim xCOGSVC As Single
             xCOGSVC = xCOGS * getValue("% Variable COGS")
             Dim xSGAVC As Single
             xSGAVC = xSGA * getValue("% Variable SG&A")
             Dim xOtherVC As Single
             xOtherVC = xOther * getValue("% Variable Other")
-            xEBITNUM = xSales - xCOGSVC - xSGAVC - xOtherVC
-            If (xEBITDEN <> 0) Then
-                Return FormatNumber(xEBITNUM / xEBITDEN, 5)
+            xContribMargin = xSales - xCOGSVC - xSGAVC - xOtherVC
+            If (xEBIT <> 0) Then
+                Return FormatNumber(xContribMargin / xEBIT, 5)
             End If
             Return "N/A"
         End Get
@@ -1173,29 +1171,29 @@ Public Class clsSecurity
     Public ReadOnly Property getDegTotalLev() As String
         Get
             Dim xSales As Single, xCOGS As Single, xSGA As Single
-            Dim xOther As Single, xNumEBITDEN As Single
-            Dim xEBITNUM As Single, xCOGSVC As Single, xSGAVC As Single
-            Dim xOtherVC As Single, xCOGSVCCM As Single, xSGAVCCM As Single
-            Dim xOtherCM As Single, xIntExp As Single
+            Dim xOther As Single, xEBIT As Single
+            Dim xContribMargin As Single, xCOGSVC As Single, xSGAVC As Single
+            Dim xOtherVC As Single, xCOGSFixed As Single, xSGAFixed As Single
+            Dim xOtherFixed As Single, xIntExp As Single
             xSales = getValue("Sales")
             xCOGS = getValue("Cost of Goods Sold")
             xSGA = getValue("SG&A")
             xOther = getValue("Other")
-            xNumEBITDEN = xSales - xCOGS - xSGA - xOther
+            xEBIT = xSales - xCOGS - xSGA - xOther
             xCOGSVC = xCOGS * getValue("% Variable COGS")
             xSGAVC = xSGA * getValue("% Variable SG&A")
             xOtherVC = xOther * getValue("% Variable Other")
-            xEBITNUM = xSales - xCOGSVC - xSGAVC - xOtherVC
-            xCOGSVCCM = xCOGS - xCOGSVC
-            xSGAVCCM = xSGA - xSGAVC
-            xOtherCM = xOther - xOtherVC
+            xContribMargin = xSales - xCOGSVC - xSGAVC - xOtherVC
+            xCOGSFixed = xCOGS - xCOGSVC
+            xSGAFixed = xSGA - xSGAVC
+            xOtherFixed = xOther - xOtherVC
             ' Subtracting the fixed parts from the contribution margin gives EBIT again, so the
             ' value from the earlier line is replaced.
-            xNumEBITDEN = xEBITNUM - xCOGSVCCM - xSGAVCCM - xOtherCM
+            xEBIT = xContribMargin - xCOGSFixed - xSGAFixed - xOtherFixed
             xIntExp = getValue("Interest Expense")
             ' Total leverage is contribution margin / (EBIT - interest). With the defaults,
             ' 62.6703 / 49.334 = 1.27033.
-            Return ratio(xEBITNUM, xNumEBITDEN - xIntExp)
+            Return ratio(xContribMargin, xEBIT - xIntExp)
         End Get
     End Property
 
@@ -1280,7 +1278,7 @@ Public Class clsSecurity
     ''' </summary>
     Public ReadOnly Property getCashConversion() As String
         Get
-            Dim xInventoryTurn As Single, xCashConvert As Single
+            Dim xCashConvert As Single
             Dim xTempTurn As Single
             Dim xSales As Single, xINV As Single, xCOGS As Single
 
@@ -1289,26 +1287,25 @@ Public Class clsSecurity
             xCOGS = getValue("Cost of Goods Sold")
             If (xINV <> 0) Then
                 xINV = xCOGS / xINV
-                xInventoryTurn = (365 / xINV)
+                xCashConvert = (365 / xINV)
             Else
                 xINV = 0
-                xInventoryTurn = 0
+                xCashConvert = 0
             End If
             xINV = getValue("Receivables")
             If (xINV <> 0) Then
                 xINV = xSales / xINV
-                xInventoryTurn += (365 / xINV)
+                xCashConvert += (365 / xINV)
             Else
                 xINV = 0
             End If
             xINV = getValue("Payables")
             If (xINV <> 0) Then
                 xINV = xCOGS / xINV
-                xInventoryTurn -= (365 / xINV)
+                xCashConvert -= (365 / xINV)
             Else
                 xINV = 0
             End If
-            xCashConvert = xInventoryTurn
 
             Return FormatNumber(xCashConvert, 5)
         End Get
@@ -1391,11 +1388,11 @@ Public Class clsSecurity
 
     Public ReadOnly Property getInventory_Turnover() As String
         Get
-            Dim xCOGS As Single, xIT As Single, xTA As Single
+            Dim xCOGS As Single, xIT As Single, xInventory As Single
             xCOGS = getValue("Cost of Goods Sold")
-            xTA = getValue("Inventory")
-            If (xTA <> 0) Then
-                xIT = xCOGS / xTA
+            xInventory = getValue("Inventory")
+            If (xInventory <> 0) Then
+                xIT = xCOGS / xInventory
                 Return FormatNumber(xIT, 5)
             End If
             Return "N/A"
@@ -1425,7 +1422,7 @@ Public Class clsSecurity
         Dim xEBIT As Single, xCOGS As Single, xSGA As Single, xOTH As Single
         Dim xEBT As Single, xInterestExp As Single
         Dim xEBITDA As Single, xDA As Single
-        Dim intVal As Single
+        Dim rawVal As Single
 
         strFieldName = Trim(strFieldName)
         Select Case strFieldName
@@ -1457,10 +1454,10 @@ Public Class clsSecurity
                 Return xEBITDA + xDA
             Case Else
                 If (myValues Is Nothing OrElse Not myValues.ContainsKey(strFieldName)) Then Return 0
-                intVal = myValues(strFieldName).rawValue
+                rawVal = myValues(strFieldName).rawValue
 
         End Select
-        Return intVal
+        Return rawVal
     End Function
 
     Public Function getDefDenomName(ByVal strFieldName As String) As String

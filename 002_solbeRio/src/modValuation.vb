@@ -381,7 +381,7 @@ Partial Public Module modValuation
     ''' <summary>
     ''' The option's delta e^(-qT)(N(d1) - putFlag): N(d1) for a call with no dividend yield.
     ''' </summary>
-    Public Function BSOP_d1(ByVal S As Single, ByVal vol As Single, ByVal q As Single, ByVal r As Single, ByVal K As Single, ByVal T As Single, ByVal putFlag As Integer) As Single
+    Public Function BSOP_delta(ByVal S As Single, ByVal vol As Single, ByVal q As Single, ByVal r As Single, ByVal K As Single, ByVal T As Single, ByVal putFlag As Integer) As Single
         Return newBSOP(S, vol, q, r, K, T, putFlag).delta()
     End Function
 
