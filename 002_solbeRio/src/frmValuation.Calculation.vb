@@ -194,13 +194,13 @@ Partial Public Class frmValuation
 
         Try
             Dim sb As clsSecurity = security(cmbSecurity.Text)
-            ' Node "34" (Merton's model overrides only calculate1) uses calculate1; "36", "37" and
+            ' Merton's model (cmOption) overrides only calculate1 and uses it; cmREModel, cmEGModel and
             ' any path containing "2 Stage" use calculate2; every other model uses calculate1.
-            If TreeView1.SelectedNode.Name = "34" Then
+            If TreeView1.SelectedNode.Name = cmOption Then
                 vModels(intModel).calculate1(sb, dgData)
-            ElseIf TreeView1.SelectedNode.Name = "36" Then
+            ElseIf TreeView1.SelectedNode.Name = cmREModel Then
                 vModels(intModel).calculate2(sb, dgData)
-            ElseIf TreeView1.SelectedNode.Name = "37" Then
+            ElseIf TreeView1.SelectedNode.Name = cmEGModel Then
                 vModels(intModel).calculate2(sb, dgData)
             ElseIf TreeView1.SelectedNode.FullPath.Contains("2 Stage") Then
                 vModels(intModel).calculate2(sb, dgData)
@@ -333,26 +333,26 @@ Partial Public Class frmValuation
         security = New Dictionary(Of String, clsSecurity)
 
         Dim counter As Integer
-        Dim face As clsProcessDataContents
+        Dim chunkParser As clsProcessDataContents
         Dim thr As System.Threading.Thread
 
         Do While True
             setlabeltext(lblStatus, "Please wait... Bytes remaining: " & contents.Length, Color.Navy, Color.White)
             If contents.Length < 1000000 Then
-                face = New clsProcessDataContents
-                face.contents = contents
+                chunkParser = New clsProcessDataContents
+                chunkParser.contents = contents
                 ' The final piece, under 1,000,000 characters, is processed on the UI thread, and
                 ' the loop ends.
-                face.processDataSubString()
+                chunkParser.processDataSubString()
                 Exit Do
             Else
                 ' Chunks end at the first line break at or after 1,000,000 characters, so no
                 ' record is split between two chunks.
                 counter = contents.IndexOf(Environment.NewLine, 1000000)
-                ' Create a new face
-                face = New clsProcessDataContents
-                face.contents = contents.Substring(0, counter)
-                thr = New System.Threading.Thread(AddressOf face.processDataSubString)
+                ' A new parser for this chunk
+                chunkParser = New clsProcessDataContents
+                chunkParser.contents = contents.Substring(0, counter)
+                thr = New System.Threading.Thread(AddressOf chunkParser.processDataSubString)
                 thr.Start()
                 ' Skips the line break that ends the chunk, so the next chunk starts at the
                 ' beginning of a record.

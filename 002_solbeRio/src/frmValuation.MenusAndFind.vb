@@ -83,7 +83,7 @@ Partial Public Class frmValuation
     ''' just for this keystroke. The first DoEvents lets focus land before the key is sent, and the
     ''' second lets the key be handled before shortcuts are turned off again.
     ''' </summary>
-    Private Sub Label2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblFindRight.Click
+    Private Sub lblFindRight_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblFindRight.Click
         browserRight.WebBrowserShortcutsEnabled = True
         browserRight.Select()
         Application.DoEvents()
@@ -375,7 +375,7 @@ Partial Public Class frmValuation
 
             v3.childForm = True
 
-            v3.noRSH = False
+            v3.noRHS = False
             v3.hideTextbook()
             v3.TopLevel = False
             v3.Dock = DockStyle.Fill

@@ -37,7 +37,7 @@ Partial Public Class frmValuation
         s.save()
         s = Nothing
     End Sub
-    Private Sub excelIsInstalled()
+    Private Sub checkExcelAndInternet()
         'after opening the software, check if Excel is installed on the system
         Dim strStatus As String = ""
         Try
@@ -177,8 +177,7 @@ Partial Public Class frmValuation
         strb.Append("SIC Code")
         strb.append(chr(9))
         ' Each name is followed by a tab, so the copied line ends with a tab.
-        Dim arr As ArrayList = sec.getFieldList
-        For Each strName In arr
+        For Each strName In sec.getFieldList
             strb.Append(strName)
             strb.Append(Chr(9))
         Next
@@ -263,7 +262,7 @@ Partial Public Class frmValuation
             Exit Sub
         End If
 
-        Dim intTimeStk As Integer = cmbSecurity.SelectedIndex
+        Dim intPreviousStock As Integer = cmbSecurity.SelectedIndex
         Me.Cursor = Cursors.WaitCursor
         ' Requires a node to be selected in TreeView1. FullPath joins levels with "\", which is
         ' turned into ";" for the window title.
@@ -400,7 +399,7 @@ Partial Public Class frmValuation
         boolCalcAll = False
         ' Restores the stock that was selected before Calculate All. The click then recalculates
         ' it, so the single-stock view matches the selection again.
-        cmbSecurity.SelectedIndex = intTimeStk
+        cmbSecurity.SelectedIndex = intPreviousStock
         Me.cmdCalculate.PerformClick()
     End Sub
     Private Sub openSavedDataset()
@@ -408,7 +407,7 @@ Partial Public Class frmValuation
             myMsgBox("You cannot open a saved dataset in the demo version")
             Exit Sub
         End If
-        Dim strFileName As String
+        Dim strFileContents As String
         Dim ofd As OpenFileDialog = New OpenFileDialog
         With ofd
             .DefaultExt = ".txt"
@@ -420,13 +419,13 @@ Partial Public Class frmValuation
         If ofd.ShowDialog = DialogResult.Cancel Then Exit Sub
         Me.Cursor = Cursors.WaitCursor
         setlabeltext(Me.lblStatus, "Reading File", Color.LightGreen, Color.Black)
-        ' The whole file is read into strFileName and passed to processDataContents as text.
+        ' The whole file is read into strFileContents and passed to processDataContents as text.
         Dim tr As TextReader = File.OpenText(ofd.FileName)
-        strFileName = tr.ReadToEnd
+        strFileContents = tr.ReadToEnd
         tr.Close()
 
         setlabeltext(Me.lblStatus, "Processing File, please wait", Color.LightGreen, Color.Black)
-        processDataContents(strFileName)
+        processDataContents(strFileContents)
         autoSizeComboBox(cmbSecurity)
         cmbSecurity.SelectedIndex = 0
 
@@ -521,11 +520,11 @@ Partial Public Class frmValuation
         Me.Cursor = Cursors.Arrow
     End Sub
 
-    Private Sub SplitContainer3_SplitterMoved(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterEventArgs) Handles splitTextbook.SplitterMoved
+    Private Sub splitTextbook_SplitterMoved(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterEventArgs) Handles splitTextbook.SplitterMoved
         Me.resizeAll()
     End Sub
 
-    Private Sub SplitContainer2_SplitterMoved_1(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterEventArgs) Handles splitBottom.SplitterMoved
+    Private Sub splitBottom_SplitterMoved(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterEventArgs) Handles splitBottom.SplitterMoved
         Me.resizeAll()
     End Sub
     Private Sub tvSupport_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles tvSupport.AfterSelect

@@ -200,7 +200,7 @@ Partial Public Class frmValuation
         ' spreadsheet menus are hidden only when addXLS returns False, not when it throws.
         Try
             'See if Excel is installed
-            excelIsInstalled()
+            checkExcelAndInternet()
 
             'Load the spreadsheets
             If Not addXLS(tsCMBXLS) Then
@@ -240,7 +240,7 @@ Partial Public Class frmValuation
             vList.Add(v1)
         End If
         v1.childForm = True
-        v1.noRSH = True
+        v1.noRHS = True
         v1.hideTextbook()
         v1.hideMenu()
         splitBottomViewers.SplitterDistance = CInt(splitBottomViewers.Width * 0.5)
@@ -263,7 +263,7 @@ Partial Public Class frmValuation
 
         End If
         v2.childForm = True
-        v2.noRSH = True
+        v2.noRHS = True
         v2.hideTextbook()
         v2.hideMenu()
         v2.TopLevel = False

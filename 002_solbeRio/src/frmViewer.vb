@@ -20,7 +20,7 @@ Public Class frmViewer
     ''' <summary>
     ''' When True, both the right-click menu and the transfer to the collector are turned off.
     ''' </summary>
-    Public Property noRSH() As Boolean
+    Public Property noRHS() As Boolean
         Get
             Return _noRHS
         End Get
@@ -53,19 +53,19 @@ Public Class frmViewer
         Me.Hide()
         If _childForm Then Exit Sub
         If e.CloseReason = CloseReason.WindowsShutDown Or e.CloseReason = CloseReason.ApplicationExitCall Then Exit Sub
-        Dim lastVisible As Integer = -1
+        Dim firstVisible As Integer = -1
         ' The loop stops at the first visible entry in vList; that viewer is brought back, and the
         ' startup form is used only when no viewer is visible.
         For i As Integer = 0 To vList.Count - 1
-            If vList.Item(i).Visible Then lastVisible = i : Exit For
+            If vList.Item(i).Visible Then firstVisible = i : Exit For
         Next i
-        If lastVisible = -1 Then
+        If firstVisible = -1 Then
             frmVTStartup.Show()
             frmVTStartup.WindowState = FormWindowState.Normal
             frmVTStartup.BringToFront()
         Else
-            vList.Item(lastVisible).Show()
-            vList.Item(lastVisible).WindowState = FormWindowState.Normal
+            vList.Item(firstVisible).Show()
+            vList.Item(firstVisible).WindowState = FormWindowState.Normal
         End If
         e.Cancel = True
         Me.Hide()
@@ -136,12 +136,12 @@ Public Class frmViewer
 
         ' The cached index is downloaded again when its write date is not today. The result of
         ' that download is ignored, so if it fails the older cached file is read instead.
-        If IO.File.Exists(tempFilePath & "vt\" & "garreriaSECIndex.txtvt") Then
-            Dim myDate As Date = IO.File.GetLastWriteTime(tempFilePath & "vt\" & "garreriaSECIndex.txtvt")
+        If IO.File.Exists(tempFilePath & "vt\" & garreriaIndexTxtvt) Then
+            Dim myDate As Date = IO.File.GetLastWriteTime(tempFilePath & "vt\" & garreriaIndexTxtvt)
             If myDate.Year <> Now.Year Or myDate.Month <> Now.Month Or myDate.Day <> Now.Day Then
                 downLoadGARRERIAIndex()
             End If
-            processIndexFile(tempFilePath & "vt\" & "garreriaSECIndex.txtvt")
+            processIndexFile(tempFilePath & "vt\" & garreriaIndexTxtvt)
         Else
             ' With no cached index, a failed download leaves the company list empty.
             If downLoadGARRERIAIndex() = False Then
@@ -149,7 +149,7 @@ Public Class frmViewer
                 Exit Sub
             End If
 
-            processIndexFile(tempFilePath & "vt\" & "garreriaSECIndex.txtvt")
+            processIndexFile(tempFilePath & "vt\" & garreriaIndexTxtvt)
         End If
     End Sub
 
@@ -209,7 +209,7 @@ Public Class frmViewer
             Return False
         End Try
         Try
-            Return downLoadFile(strGARRERIAPath & stV & "sec_edgar/garreriaSECIndex.txtvt", tempFilePath & "vt\" & "garreriaSECIndex.txtvt", Nothing, Nothing)
+            Return downLoadFile(strGARRERIAPath & stV & "sec_edgar/garreriaSECIndex.txtvt", tempFilePath & "vt\" & garreriaIndexTxtvt, Nothing, Nothing)
         Catch ex As Exception
             Return False
         End Try
@@ -224,31 +224,31 @@ Public Class frmViewer
     ''' their line text, which begins with the name.
     ''' </summary>
     Private Sub processIndexFile(ByVal fName As String)
-        Dim txt As String = readFile(tempFilePath & "vt\" & "garreriaSECIndex.txtvt")
+        Dim txt As String = readFile(tempFilePath & "vt\" & garreriaIndexTxtvt)
         txt = Decompress(txt)
         indexLines = Split(txt, Environment.NewLine)
         Array.Sort(indexLines)
         secFileList = New Dictionary(Of String, clsSECItem)
-        Dim secName As clsSECItem = New clsSECItem
-        secName.secName = "Select Company.."
+        Dim secItem As clsSECItem = New clsSECItem
+        secItem.secName = "Select Company.."
         cmbName1.Items.Clear()
         ' Index 0 holds the "Select Company.." placeholder, so real companies start at index 1.
-        cmbName1.Items.Add(secName)
+        cmbName1.Items.Add(secItem)
         For i As Integer = 0 To indexLines.GetUpperBound(0)
             Dim stSplit() As String = Split(indexLines(i), "=")
             If stSplit.GetUpperBound(0) < 5 Then Continue For
             If Not secFileList.ContainsKey(stSplit(0)) Then
-                secName = New clsSECItem
-                secName.secName = stSplit(0)
-                secName.CIK = stSplit(1)
-                secName.ticker = stSplit(4)
-                secName.addFileName(stSplit(3), stSplit(5))
-                secFileList.Add(secName.secName, secName)
+                secItem = New clsSECItem
+                secItem.secName = stSplit(0)
+                secItem.CIK = stSplit(1)
+                secItem.ticker = stSplit(4)
+                secItem.addFileName(stSplit(3), stSplit(5))
+                secFileList.Add(secItem.secName, secItem)
 
-                cmbName1.Items.Add(secName)
+                cmbName1.Items.Add(secItem)
             Else
-                secName = secFileList(stSplit(0))
-                secName.addFileName(stSplit(3), stSplit(5))
+                secItem = secFileList(stSplit(0))
+                secItem.addFileName(stSplit(3), stSplit(5))
             End If
         Next i
         ' Setting SelectedIndex raises cmbName1_SelectedIndexChanged, which loads the first
@@ -358,7 +358,7 @@ Public Class frmViewer
             ' This check keeps a single separator after "sec_edgar". The URL uses forward slashes
             ' and the local path backslashes.
             If myDate.fileName.StartsWith("\") Then
-                urlName = strGARRERIAPath & stV & "sec_edgar" & myDate.fileName
+                urlName = strGARRERIAPath & stV & sec_edgar_folder & myDate.fileName
             Else
                 urlName = strGARRERIAPath & stV & "sec_edgar\" & myDate.fileName
             End If
@@ -688,7 +688,7 @@ Public Class frmViewer
             myMsgBox("Unable to download the GARRERIA Index file.  You must have permissions to download temporary files to use the viewer.")
             Exit Sub
         End If
-        processIndexFile(tempFilePath & "vt\" & "garreriaSECIndex.txtvt")
+        processIndexFile(tempFilePath & "vt\" & garreriaIndexTxtvt)
     End Sub
 
     Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
@@ -768,7 +768,7 @@ Public Class frmViewer
     End Sub
 
     Private Sub dg_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dg.MouseUp
-        If noRSH = True Then Exit Sub
+        If noRHS = True Then Exit Sub
         Dim ht As DataGridView.HitTestInfo = dg.HitTest(e.X, e.Y)
         ' The menu opens only for a right-click on a cell. The attach item is hidden while no
         ' field is selected.
@@ -811,15 +811,15 @@ Public Class frmViewer
     ''' 1 is non-empty, up to nCollect; six columns leave room for three values.
     ''' </summary>
     Private Sub transferToCollector()
-        If noRSH = True Then Exit Sub
+        If noRHS = True Then Exit Sub
 
         If dg.SelectedCells.Count > 0 Then
-            Dim lastRow As New ArrayList
+            Dim copiedRows As New ArrayList
             Dim rowContents(nCollect - 1) As String
             Dim i, i1, i2 As Integer
             For Each myCell As DataGridViewCell In dg.SelectedCells
                 i = myCell.RowIndex
-                If Not lastRow.Contains(i) Then
+                If Not copiedRows.Contains(i) Then
                     rowContents = New String(nCollect - 1) {}
                     rowContents(0) = cmbName1.Text
                     rowContents(1) = cmbDate1.Text
@@ -833,7 +833,7 @@ Public Class frmViewer
                         End If
                     Next i1
                     dgCollect.Rows.Add(rowContents)
-                    lastRow.Add(i)
+                    copiedRows.Add(i)
                 End If
                 myCell.Selected = False
             Next myCell
