@@ -371,7 +371,7 @@ Public Class clsDraw
         If arrPlotData.Count = 0 Then Exit Sub
 
         Dim i As Integer
-        Dim prevPlot As plotPoint, plt As Pen
+        Dim pt As plotPoint, plt As Pen
         plt = New Pen(dScale.clr)
         plt.Width = 2
 
@@ -379,15 +379,15 @@ Public Class clsDraw
         Dim g As Graphics = setupGraphics(bm)
         ' The first point only sets the start. n points draw n - 1 segments, so a single point
         ' draws nothing.
-        prevPlot = arrPlotData.Item(0)
+        pt = arrPlotData.Item(0)
         Dim sx, nx As Single, sy, ny As Single    ' scaled X and Y values
-        sx = dScale.c + dScale.d * prevPlot.x
-        sy = dScale.a + dScale.b * prevPlot.y
+        sx = dScale.c + dScale.d * pt.x
+        sy = dScale.a + dScale.b * pt.y
 
         For i = 1 To arrPlotData.Count - 1
-            prevPlot = arrPlotData.Item(i)
-            nx = dScale.c + dScale.d * prevPlot.x
-            ny = dScale.a + dScale.b * prevPlot.y
+            pt = arrPlotData.Item(i)
+            nx = dScale.c + dScale.d * pt.x
+            ny = dScale.a + dScale.b * pt.y
             g.DrawLine(plt, sx, sy, nx, ny)
             sx = nx : sy = ny
         Next
@@ -402,7 +402,7 @@ Public Class clsDraw
         If arrPlotData.Count = 0 Then Exit Sub
 
         Dim i As Integer
-        Dim prevPlot As plotPoint, plt As Pen, clr As Color, brsh As SolidBrush
+        Dim pt As plotPoint, plt As Pen, clr As Color, brsh As SolidBrush
         brsh = New SolidBrush(Color.Blue)
         plt = New Pen(Color.AliceBlue)
         plt.Width = 2
@@ -412,10 +412,10 @@ Public Class clsDraw
         Dim sx, sy As Single                      ' scaled X and Y values
 
         For i = 0 To arrPlotData.Count - 1
-            prevPlot = arrPlotData.Item(i)
-            sx = dScale.c + dScale.d * prevPlot.x
-            sy = dScale.a + dScale.b * prevPlot.y
-            clr = prevPlot.clr
+            pt = arrPlotData.Item(i)
+            sx = dScale.c + dScale.d * pt.x
+            sy = dScale.a + dScale.b * pt.y
+            clr = pt.clr
 
             plt.Color = Color.Yellow
             plt.Color = clr

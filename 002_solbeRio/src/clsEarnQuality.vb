@@ -44,7 +44,7 @@ Public Class clsEarnQuality
         Dim op_assets, op_liab, agg_bs, agg_cfs, aro_bs, aro_cfs, pct_op_accruals As Single
         Dim avg_net_op_assets, mktPrice, cfo, pe, ps, pb, np_per_share As Single
         Dim total_assets, cashEquiv, tot_liab, long_ltd, ltdw1yr, sbrws As Single
-        Dim net_inc, cff, cfi, noa, noa_1yr As Single
+        Dim net_inc, cfOperating, cfi, noa, noa_1yr As Single
         Dim sales, equity As Single
         'COLUMN 1
         total_assets = cSecurity.getValue("Total Assets")
@@ -82,11 +82,11 @@ Public Class clsEarnQuality
 
         'COLUMN 2
         net_inc = cSecurity.getValue("Net Income")
-        cff = cSecurity.getValue("Net Cash provided by Operating Activities")
+        cfOperating = cSecurity.getValue("Net Cash provided by Operating Activities")
         cfi = cSecurity.getValue("Net Cash used in Investing Activities")
         ' Investing cash flow is subtracted as stored, so its sign carries into the result: net
         ' income 60, operating cash 80 and investing -50 give 60 - 80 + 50 = 30.
-        agg_cfs = net_inc - cff - cfi
+        agg_cfs = net_inc - cfOperating - cfi
         Call setGrid("Aggregate Accruals (Cash Flow)", agg_cfs, grd, calcColor)
         ' Same denominator as the balance-sheet ratio, so both show N/A together.
         If avg_net_op_assets <> 0 Then

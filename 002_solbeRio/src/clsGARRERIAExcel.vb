@@ -381,11 +381,11 @@ Public Class clsGARRERIAExcel
             nrows = rng.Rows.Count
             ncols = rng.Columns.Count
             Dim i As Integer
-            Dim sRows() As String
-            Dim sCols() As String
+            Dim fields() As String
+            Dim cells() As String
             Dim nLast As Integer
-            sCols = Split(strFont, Chr(31))
-            nLast = UBound(sCols)
+            cells = Split(strFont, Chr(31))
+            nLast = UBound(cells)
             i = 0
             For iRow = 1 To nrows
                 For iColumn = 1 To ncols
@@ -398,22 +398,22 @@ Public Class clsGARRERIAExcel
                     End If
                     ' Fields are read in the order getFontStringFromExcel writes them:
                     ' colorindex|size|bold|italic|name|.
-                    sRows = Split(sCols(i), "|")
-                    rng.Cells(iRow, iColumn).interior.colorindex = myToInteger(sRows(0))
-                    rng.Cells(iRow, iColumn).font.size = myToDouble(sRows(1))
+                    fields = Split(cells(i), "|")
+                    rng.Cells(iRow, iColumn).interior.colorindex = myToInteger(fields(0))
+                    rng.Cells(iRow, iColumn).font.size = myToDouble(fields(1))
                     ' Only "false" in any case clears bold. Any other value, including an empty
                     ' field, sets it.
-                    If myToString(sRows(2).ToLower) = "false" Then
+                    If myToString(fields(2).ToLower) = "false" Then
                         rng.Cells(iRow, iColumn).font.bold = False
                     Else
                         rng.Cells(iRow, iColumn).font.bold = True
                     End If
-                    If myToString(sRows(3).ToLower) = "false" Then
+                    If myToString(fields(3).ToLower) = "false" Then
                         rng.Cells(iRow, iColumn).font.italic = False
                     Else
                         rng.Cells(iRow, iColumn).font.italic = True
                     End If
-                    rng.Cells(iRow, iColumn).font.name = myToString(sRows(4))
+                    rng.Cells(iRow, iColumn).font.name = myToString(fields(4))
 
                 Next iColumn
 
@@ -666,7 +666,7 @@ Public Class clsGARRERIAExcel
     ''' </summary>
     ''' <param name="ColumnNumber">The Column Number in integer</param>
     ''' <returns>The Alpha character of the column.  Could be up to three characters</returns>
-    ''' <remarks>2010/10/13 bug fix for the third digit</remarks>
+    ''' <remarks>Columns past 702 ("ZZ") get three letters, so 703 gives "AAA" and 16384 gives "XFD". Values below 1 or above 16384 return "".</remarks>
     Public Function exlColumnLetter(ByVal ColumnNumber As Integer) As String
         If ColumnNumber <= 0 Then
             Return ""

@@ -33,8 +33,7 @@ Public Class clsGARRERIAHashList
 	End Function
 	Public ReadOnly Property item(ByVal key As String) As Object
 		Get
-			Dim result As Object = MyBase.BaseGet(key)
-			Return result
+			Return MyBase.BaseGet(key)
 		End Get
 	End Property
 	Public Sub Clear()

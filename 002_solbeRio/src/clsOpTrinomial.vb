@@ -248,7 +248,7 @@ Public Class clsOpTrinomial
     ''' one delT later, per year. Vega uses a bump of 0.01 percent of volatility. The tree needs at
     ''' least 3 steps.
     ''' </summary>
-    Private Sub impVol_calculateGreeks() Implements modValuation.IOptionAnalytics.calculateGreeks
+    Private Sub calculateGreeks() Implements modValuation.IOptionAnalytics.calculateGreeks
 
         Dim y1 As Single, tmpy As Single
         Dim tmpsig As Single

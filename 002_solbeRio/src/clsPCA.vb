@@ -19,7 +19,7 @@ Public Class clsPCA
   
     Public Sub getIntensity(ByRef x() As Single, ByVal iFactor As Integer)
 
-        Dim prevVals(nAssets) As Single
+        Dim rawVals(nAssets) As Single
 
         ReDim x(nObservations)
 
@@ -31,12 +31,12 @@ Public Class clsPCA
         For i = 1 To nObservations
 
             For j = 1 To nAssets
-                prevVals(j) = zmean(j) + LocalData(j, i)
+                rawVals(j) = zmean(j) + LocalData(j, i)
             Next
 
             x(i) = 0
             For j = 1 To nAssets
-                x(i) = x(i) + evec(j, iFactor) * prevVals(j)
+                x(i) = x(i) + evec(j, iFactor) * rawVals(j)
             Next
 
 
@@ -154,7 +154,7 @@ Public Class clsPCA
 
         ' Calculate the correlations and get mean and std. dev
 
-        If MatrixType = 0 Then
+        If MatrixType = cCovariances Then
             CovMat(nObservations, nAssets, LocalData)
         Else
             CorMat(nObservations, nAssets, LocalData)
@@ -187,7 +187,7 @@ Public Class clsPCA
 
         ' Calculate the correlations and get mean and std. dev
 
-        If MatrixType = 0 Then
+        If MatrixType = cCovariances Then
             CovMat(nObs, nAssets, xData)
         Else
             CorMat(nObs, nAssets, xData)

@@ -114,38 +114,38 @@ Public Class frmDataEdit
             c.Name = c.HeaderText
             c.ReadOnly = True
             c.Frozen = True
-            .Add(CType(c, DataGridViewColumn))
+            .Add(c)
 
             c = New DataGridViewTextBoxColumn
             c.HeaderText = cCValue
             c.Name = c.HeaderText
             c.ReadOnly = False
-            .Add(CType(c, DataGridViewColumn))
+            .Add(c)
 
             c = New DataGridViewTextBoxColumn
             c.HeaderText = cCPSValue
             c.Name = c.HeaderText
             c.ReadOnly = True
-            .Add(CType(c, DataGridViewColumn))
+            .Add(c)
 
             c = New DataGridViewTextBoxColumn
             c.HeaderText = cDen
             c.Name = c.HeaderText
             c.ReadOnly = True
-            .Add(CType(c, DataGridViewColumn))
+            .Add(c)
 
             c = New DataGridViewTextBoxColumn
             c.HeaderText = cDValue
             c.Name = c.HeaderText
             c.ReadOnly = True
-            .Add(CType(c, DataGridViewColumn))
+            .Add(c)
 
             c = New DataGridViewTextBoxColumn
             c.HeaderText = cDSValue
             c.Name = c.HeaderText
             c.ReadOnly = True
             c.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-            .Add(CType(c, DataGridViewColumn))
+            .Add(c)
 
 
             For Each col In dgFSA.Columns
@@ -218,7 +218,7 @@ Public Class frmDataEdit
             dgFSA(cDen, iRow).Style.BackColor = Color.Cornsilk
         End If
     End Sub
-    Private Sub frmData_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmDataEdit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         'set the default values
         With Me.dgFSA
@@ -262,7 +262,7 @@ Public Class frmDataEdit
 
     End Sub
 
-    Private Sub frmData_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub frmDataEdit_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
 
         ' Keeps the grid filling the Values tab with a 10 pixel margin at the right and bottom.
         Me.dgFSA.Width = Me.TabPage1.Width - Me.dgFSA.Left - 10
@@ -471,14 +471,14 @@ Public Class frmDataEdit
             'Process one row of information, reading each column.
             If garreriaCommon.myToString(cols(0)).Trim <> "" AndAlso cols.GetUpperBound(0) >= 1 AndAlso garreriaCommon.myToString(cols(1)).Trim <> "" Then
                 With dgFSA
-                    Dim col As Integer
-                    For col = 0 To .RowCount - 1
+                    Dim gridRow As Integer
+                    For gridRow = 0 To .RowCount - 1
                         ' Every row whose field matches receives the pasted text as it stands.
-                        If .Item(cField, col).Value = cols(0) Then
-                            .Item(cCValue, col).Value = cols(1)
+                        If .Item(cField, gridRow).Value = cols(0) Then
+                            .Item(cCValue, gridRow).Value = cols(1)
                             If IsNumeric(cols(1)) Then cSec(cols(0)) = CSng(cols(1))
                             cSec.recalcPerShareValue(cols(0))
-                            .Item(cCPSValue, col).Value = cSec.getValue(cols(0)).ToString("N4", serverCultureInfo)
+                            .Item(cCPSValue, gridRow).Value = cSec.getValue(cols(0)).ToString("N4", serverCultureInfo)
                         End If
                     Next
                 End With

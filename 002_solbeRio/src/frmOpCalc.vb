@@ -45,9 +45,9 @@ Public Class frmOpCalc
             End If
             If rdCall.Checked Then
                 ' Call is 1 and put is -1.
-                ioptModule.optionType = 1
+                ioptModule.optionType = cTypeCallOption
             Else
-                ioptModule.optionType = -1
+                ioptModule.optionType = cTypePutOption
             End If
             ioptModule.riskFree = interestRate
             ioptModule.divYld = divyld

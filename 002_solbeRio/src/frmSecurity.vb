@@ -130,7 +130,7 @@ Public Class frmSecurity
             Exit Sub
         End If
         Dim thrList As List(Of Threading.Thread) = New List(Of System.Threading.Thread)
-        Dim colThreadList As Dictionary(Of String, frmSecurity.clsCalcDecile) = New Dictionary(Of String, frmSecurity.clsCalcDecile)
+        Dim calcByColumn As Dictionary(Of String, frmSecurity.clsCalcDecile) = New Dictionary(Of String, frmSecurity.clsCalcDecile)
         frm.Text = Me.Text & " Averages by " & strAverageBy
         frm.DataGrid1.Columns.Clear()
         frm.DataGrid1.Columns.Add(strAverageBy, strAverageBy)
@@ -144,7 +144,7 @@ Public Class frmSecurity
                 c.iList = indList
                 Dim t As Threading.Thread = New System.Threading.Thread(AddressOf c.calcAverage)
                 thrList.Add(t)
-                colThreadList.Add(col.Name, c)
+                calcByColumn.Add(col.Name, c)
                 t.Start()
             End If
         Next
@@ -171,10 +171,10 @@ Public Class frmSecurity
             .Rows.Add(indList.Count)
             For i = 0 To indList.Count - 1
                 .Item(0, i).Value = indList.Item(i)
-                For Each s As String In colThreadList.Keys
+                For Each s As String In calcByColumn.Keys
                     ' Columns of the result grid are keyed by the source column name, which is
-                    ' also the key in colThreadList.
-                    .Item(s, i).Value = FormatNumber(colThreadList.Item(s).getAvg(indList.Item(i)), 4)
+                    ' also the key in calcByColumn.
+                    .Item(s, i).Value = FormatNumber(calcByColumn.Item(s).getAvg(indList.Item(i)), 4)
                 Next
             Next
         End With
@@ -949,7 +949,7 @@ Public Class frmSecurity
             Exit Sub
         End If
         Dim thrList As List(Of Threading.Thread) = New List(Of System.Threading.Thread)
-        Dim colThreadList As Dictionary(Of String, frmSecurity.clsCalcDecile) = New Dictionary(Of String, frmSecurity.clsCalcDecile)
+        Dim calcByColumn As Dictionary(Of String, frmSecurity.clsCalcDecile) = New Dictionary(Of String, frmSecurity.clsCalcDecile)
 
         fDecile.Text = Me.Text & " Deciles"
         fDecile.DataGrid1.Columns.Clear()
@@ -963,7 +963,7 @@ Public Class frmSecurity
 
                 Dim t As Threading.Thread = New System.Threading.Thread(AddressOf c.calcDeciles)
                 thrList.Add(t)
-                colThreadList.Add(col.Name, c)
+                calcByColumn.Add(col.Name, c)
                 t.Start()
             End If
         Next
@@ -990,14 +990,14 @@ Public Class frmSecurity
             .Rows.Add(dg1.RowCount + 11)
             For i = 1 To 10
                 .Item(0, i - 1).Value = "Decile " & i.ToString
-                For Each s As String In colThreadList.Keys
-                    .Item(s, i - 1).Value = colThreadList.Item(s).getDecile(i)
+                For Each s As String In calcByColumn.Keys
+                    .Item(s, i - 1).Value = calcByColumn.Item(s).getDecile(i)
                 Next
             Next
             For i = 0 To dg1.RowCount - 1
                 .Item(0, i + 11).Value = dg1.Item(0, i).Value
-                For Each s As String In colThreadList.Keys
-                    .Item(s, i + 11).Value = FormatNumber(colThreadList.Item(s).getRank(i), 0)
+                For Each s As String In calcByColumn.Keys
+                    .Item(s, i + 11).Value = FormatNumber(calcByColumn.Item(s).getRank(i), 0)
                 Next
             Next
         End With

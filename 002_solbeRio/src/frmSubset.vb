@@ -191,32 +191,32 @@ Public Class frmSubset
     Sub setView()
         'subset security list
         Dim bs = New BindingSource()
-        Dim oSelectedDictionary As IEnumerable(Of clsSecurity)
+        Dim selectedStocks As IEnumerable(Of clsSecurity)
         If cmbSIC.Items Is Nothing OrElse cmbSIC.Items.Count = 0 Then
-            oSelectedDictionary = From c In security.Values
+            selectedStocks = From c In security.Values
                                   Select c
         ElseIf cmbSubset.Text = cViewAllStocks Then
-            oSelectedDictionary = From c In security.Values
+            selectedStocks = From c In security.Values
                                   Select c
         ElseIf cmbSubset.Text = cViewIndividual Then
-            oSelectedDictionary = From c In security.Values
+            selectedStocks = From c In security.Values
                                   Select c
         ElseIf cmbSubset.Text = cViewIndustry Then
-            oSelectedDictionary = From c In security.Values
+            selectedStocks = From c In security.Values
                                   Where c.stockIndustry = cmbSIC.Text
                                   Select c
         ElseIf cmbSubset.Text = cViewSector Then
-            oSelectedDictionary = From c In security.Values
+            selectedStocks = From c In security.Values
                                   Where c.stockSector = cmbSIC.Text
                                   Select c
         ElseIf cmbSubset.Text = cViewSIC Then
-            oSelectedDictionary = From c In security.Values
+            selectedStocks = From c In security.Values
                                   Where c.stockSIC = cmbSIC.Text
                                   Select c
         ElseIf cmbSubset.Text = cViewIndex Then
             ' Checked through indexContains rather than an equality test, since the index column
             ' is labelled "Indexes".
-            oSelectedDictionary = From c In security.Values
+            selectedStocks = From c In security.Values
                                   Where c.indexContains(cmbSIC.Text)
                                   Select c
         Else
@@ -224,7 +224,7 @@ Public Class frmSubset
         End If
         ' ToList binds a fixed list, so stocks added to or removed from security appear only after
         ' setView runs again.
-        bs.DataSource = oSelectedDictionary.ToList
+        bs.DataSource = selectedStocks.ToList
         dg.DataSource = bs
         ' Hides any extra columns the binding generates beyond the seven defined in setDataTable.
         For counter = 0 To dg.ColumnCount - 1
@@ -395,7 +395,7 @@ Public Class frmSubset
             'find ticker
             Found = False
             For Each s1 In security.Values
-                If s1.stockTicker.ToString.ToLower = lstTickers(counter).ToLower Then
+                If s1.stockTicker.ToLower = lstTickers(counter).ToLower Then
                     lstNames(counter) = s1.stockName
                     Found = True
                     Exit For

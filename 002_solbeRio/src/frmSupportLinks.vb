@@ -225,16 +225,16 @@ Public Class frmSupportLinks
 
         Dim aFileReader As System.IO.TextReader
         aFileReader = System.IO.File.OpenText(myODialog.FileName)
-        Dim readFile As String = aFileReader.ReadToEnd()
+        Dim fileText As String = aFileReader.ReadToEnd()
         aFileReader.Close()
 
         ' Each saved line has the form name=type=value, for example "ABC=Yahoo Ticker=ABC.L".
         ' Lines with fewer than three parts are skipped, and parts after the third are ignored.
-        Dim readLines() As String = Split(readFile, Environment.NewLine)
+        Dim readLines() As String = Split(fileText, Environment.NewLine)
 
         Dim countLines As Integer = readLines.GetUpperBound(0)
         Dim i As Integer
-        Dim fileLines() As String
+        Dim fields() As String
 
         Dim aSecurity As clsSecurity
 
@@ -243,21 +243,21 @@ Public Class frmSupportLinks
 
         For i = 0 To countLines
 
-            fileLines = readLines(i).Split("=")
-            If fileLines.GetUpperBound(0) >= 2 Then
+            fields = readLines(i).Split("=")
+            If fields.GetUpperBound(0) >= 2 Then
 
-                If myTickers.ContainsKey(fileLines(0)) Then
-                    aSecurity = myTickers(fileLines(0))
+                If myTickers.ContainsKey(fields(0)) Then
+                    aSecurity = myTickers(fields(0))
                 Else
                     aSecurity = New clsSecurity
-                    aSecurity.secName = fileLines(0)
+                    aSecurity.secName = fields(0)
                     myTickers.Add(aSecurity.secName, aSecurity)
                 End If
 
                 ' Ticker types the security does not have are ignored. The type "Filing Type" sets
                 ' the filing type instead.
-                If aSecurity.hasTickerType(fileLines(1)) Then aSecurity.setTicker(fileLines(1), fileLines(2))
-                If fileLines(1) = "Filing Type" Then aSecurity.filingType = fileLines(2)
+                If aSecurity.hasTickerType(fields(1)) Then aSecurity.setTicker(fields(1), fields(2))
+                If fields(1) = "Filing Type" Then aSecurity.filingType = fields(2)
 
             End If
 

@@ -299,11 +299,7 @@ Public Class frmUSHistory
         Return strURL
     End Function
     Private Function createFRBURL(ByVal strTicker As String) As String
-        Dim strURL As String
-
-        strURL = "http://www.seriesarchive.example/FRBData/" & strTicker & "_monthly.txt"
-
-        Return strURL
+        Return "http://www.seriesarchive.example/FRBData/" & strTicker & "_monthly.txt"
     End Function
 
     '1/10/02,5.41
@@ -451,9 +447,7 @@ Public Class frmUSHistory
             Using objResponse As WebResponse = objWebRequest.GetResponse()
                 Dim objStream As Stream = objResponse.GetResponseStream()
                 Using objReader As New StreamReader(objStream, System.Text.Encoding.UTF8)
-                    Dim strWebPage As String = objReader.ReadToEnd()
-
-                    Return strWebPage
+                    Return objReader.ReadToEnd()
                 End Using
             End Using
         Catch ex As Exception
@@ -909,7 +903,7 @@ Public Class frmUSHistory
         Dim iTotalArraySize As Integer
         Dim iLineCounter As Integer
         Dim iIndexPairCounter As Integer
-        Dim stgMasterString As String = "incorrectstring"
+        Dim heading As String = "incorrectstring"
         Dim strData As String
         Dim ex As Exception
         strData = cItem.strData
@@ -921,14 +915,14 @@ Public Class frmUSHistory
 
             'Some useful variables are:
             ' iTotalArraySize = maximum index number of astLineArray
-            'stgMasterString = The string that contains all the data
+            ' heading = the section heading (lower case) searched for in astLineArray
 
             Select Case curveType
                 Case cCurrentCMT
-                    stgMasterString = ("Treasury constant maturities").ToLower
+                    heading = ("Treasury constant maturities").ToLower
                     iTotalArraySize = astLineArray.GetUpperBound(0)
                     For iLineCounter = 0 To iTotalArraySize
-                        If astLineArray(iLineCounter).ToLower.Contains(stgMasterString.ToLower) Then
+                        If astLineArray(iLineCounter).ToLower.Contains(heading.ToLower) Then
                             ReDim cItem.strDates(11)
                             ReDim cItem.values(11)
                             ICount = 1
@@ -953,10 +947,10 @@ Public Class frmUSHistory
                         End If
                     Next iLineCounter
                 Case cCurrentTIPS
-                    stgMasterString = ("Inflation indexed").ToLower
+                    heading = ("Inflation indexed").ToLower
                     iTotalArraySize = astLineArray.GetUpperBound(0)
                     For iLineCounter = 0 To iTotalArraySize
-                        If astLineArray(iLineCounter).ToLower.Contains(stgMasterString.ToLower) Then
+                        If astLineArray(iLineCounter).ToLower.Contains(heading.ToLower) Then
                             ReDim cItem.strDates(5)
                             ReDim cItem.values(5)
                             ICount = 1
@@ -977,10 +971,10 @@ Public Class frmUSHistory
                         End If
                     Next iLineCounter
                 Case cCurrentCorp
-                    stgMasterString = ("Moody's").ToLower
+                    heading = ("Moody's").ToLower
                     iTotalArraySize = astLineArray.GetUpperBound(0)
                     For iLineCounter = 0 To iTotalArraySize
-                        If astLineArray(iLineCounter).ToLower.Contains(stgMasterString.ToLower) Then
+                        If astLineArray(iLineCounter).ToLower.Contains(heading.ToLower) Then
                             ReDim cItem.strDates(2)
                             ReDim cItem.values(2)
                             ICount = 1
@@ -1093,13 +1087,9 @@ Public Class frmUSHistory
         End If
 
         Try
-            Dim X As String
-
-            X = cmbDataItems.Text
-
             ' "All" is the first entry added for every historical type. It plots every series of
             ' the list together.
-            If X = "All" Then
+            If cmbDataItems.Text = "All" Then
                 c = plotAllSeries(cHash)
             Else
                 c = plotOneSeries(cHash, cmbDataItems.Text)
@@ -1374,7 +1364,7 @@ Public Class frmUSHistory
     Private Sub btnPCA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPCA.Click
         If cHash Is Nothing Then Exit Sub
 
-        Dim varLocal As New clsPCA
+        Dim pca As New clsPCA
         Try
 
             Dim cmx As comboBoxItems
@@ -1394,7 +1384,7 @@ Public Class frmUSHistory
             ' Each series gives iEnd - iStart observations, because the point at iStart is only
             ' the base for the first change. With From index 10 and To index 22, there are 12
             ' observations, i = 11 to 22.
-            varLocal.InitializeLocalData(cHash.Keys.Count, iEnd - iStart)
+            pca.InitializeLocalData(cHash.Keys.Count, iEnd - iStart)
             icount = 0
             For Each key In cHash.Keys
                 cItem = cHash.item(key)
@@ -1410,20 +1400,20 @@ Public Class frmUSHistory
                 icount = icount + 1
                 If rdLevel.Checked Then
                     For i = iStart + 1 To iEnd
-                        varLocal.SetLocalData(icount, i - iStart, cItem.values(i))
+                        pca.SetLocalData(icount, i - iStart, cItem.values(i))
                     Next i
                 ElseIf rdChanges.Checked Then
                     For i = iStart + 1 To iEnd
-                        varLocal.SetLocalData(icount, i - iStart, cItem.values(i) - cItem.values(i - 1))
+                        pca.SetLocalData(icount, i - iStart, cItem.values(i) - cItem.values(i - 1))
                     Next i
                 Else
                     For i = iStart + 1 To iEnd
-                        varLocal.SetLocalData(icount, i - iStart, Math.Log(cItem.values(i) / cItem.values(i - 1)))
+                        pca.SetLocalData(icount, i - iStart, Math.Log(cItem.values(i) / cItem.values(i - 1)))
                     Next i
                 End If
             Next key
 
-            varLocal.DoPCALocalData(varLocal.cCovariances)
+            pca.DoPCALocalData(pca.cCovariances)
             dg1.Columns.Clear()
             dg1.Columns.Add("c0", "")
             dg1.Columns.Add("c1", "Mean")
@@ -1441,15 +1431,15 @@ Public Class frmUSHistory
             For Each key In cHash.Keys
                 icount = icount + 1
                 dg1.Item(0, 1 + icount).Value = key
-                dg1.Item(icount + 1, 0).Value = Format(Math.Sqrt(varLocal.GetEval(icount)), "#####0.0000")
-                dg1.Item(icount + 1, 1).Value = Format(varLocal.GetProportion(icount) * 100, "#####0.0000")
-                dg1.Item(1, 1 + icount).Value = Format(varLocal.GetMean(icount), "#####0.0000")
+                dg1.Item(icount + 1, 0).Value = Format(Math.Sqrt(pca.GetEval(icount)), "#####0.0000")
+                dg1.Item(icount + 1, 1).Value = Format(pca.GetProportion(icount) * 100, "#####0.0000")
+                dg1.Item(1, 1 + icount).Value = Format(pca.GetMean(icount), "#####0.0000")
             Next key
             For i = 1 To cHash.Keys.Count
                 For j = 1 To cHash.Keys.Count
                     ' Grid row i + 1 is series i and column j + 1 is factor j, so each column
                     ' holds one factor's loadings across the series.
-                    dg1(j + 1, i + 1).Value = Format(varLocal.GetEvec(i, j), "#####0.0000")
+                    dg1(j + 1, i + 1).Value = Format(pca.GetEvec(i, j), "#####0.0000")
                 Next j
             Next i
 
@@ -1611,7 +1601,7 @@ Public Class frmUSHistory
         Dim strData As String
         Dim tArr As String()
         Dim blanks As Integer
-        Dim comma As Integer
+        Dim j As Integer
 
         strData = Clipboard.GetText()
         strarray = Split(strData, Environment.NewLine)
@@ -1653,12 +1643,12 @@ Public Class frmUSHistory
                 Exit Sub
             End If
             ' The names become hash-list keys, so each must be unique.
-            For comma = i + 1 To iNumCols
-                If tArr(i) = tArr(comma) Then
+            For j = i + 1 To iNumCols
+                If tArr(i) = tArr(j) Then
                     MsgBox("Invalid format.  The series names must be unique.  You have a repeated name", MsgBoxStyle.Information)
                     Exit Sub
                 End If
-            Next comma
+            Next j
         Next i
 
 
@@ -1705,18 +1695,18 @@ Public Class frmUSHistory
         strarray(0) = CType(myData.item(nameArray.Item(0)), itemData).strDates(1)
         strarray(1) = CType(myData.item(nameArray.Item(0)), itemData).strDates(iNumRows)
 
-        Dim [cDate] As Date
+        Dim startDate As Date
         Dim endDate As Date
 
         ' Dates are parsed with the current culture.
-        If Not Date.TryParse(strarray(0), [cDate]) Or Not Date.TryParse(strarray(1), endDate) Then
+        If Not Date.TryParse(strarray(0), startDate) Or Not Date.TryParse(strarray(1), endDate) Then
             MsgBox("Invalid data format. The first column must consist of dates starting in the second row. ", MsgBoxStyle.Information)
             Exit Sub
 
         End If
 
         'if the data are descending, reverse the order of the data
-        If Date.Compare([cDate], endDate) > 0 Then
+        If Date.Compare(startDate, endDate) > 0 Then
             u = nameArray.Count - 1
             For k = 0 To u
                 ' Only slots 1 to iNumRows are reversed, so slot 0 stays unused and the data run

@@ -78,7 +78,7 @@ Public Class frmVTStartup
     ''' Spreadsheet cleanup must run first, because End ends the process without raising the closing
     ''' events.
     ''' </summary>
-    Private Sub PictureBox4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbExit.Click
+    Private Sub pbExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbExit.Click
         '--try to clean up first
         cleanExcelInstances()
 
@@ -86,23 +86,23 @@ Public Class frmVTStartup
         End
     End Sub
 
-    Private Sub PictureBox2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbViewer.Click
+    Private Sub pbViewer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbViewer.Click
         showSEC()
         '--close this window
         Me.Hide()
     End Sub
 
-    Private Sub PictureBox3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbFSA.Click
+    Private Sub pbFSA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbFSA.Click
         showFSA()
         '--close this window
         Me.Hide()
     End Sub
 
-    Private Sub PictureBox5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbInfo.Click
+    Private Sub pbInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbInfo.Click
         showAboutVT()
     End Sub
 
-    Private Sub PictureBox6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbLegal.Click
+    Private Sub pbLegal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbLegal.Click
         Dim sb As String
         Try
             ' If no browser opens, the error is ignored and the dialog below still shows the

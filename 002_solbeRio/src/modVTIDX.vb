@@ -298,8 +298,7 @@ Public Class clsSettings
     End Function
     Sub save()
         Try
-            Dim FILE_NAME As String = fullFileName
-            Dim objWriter As New System.IO.StreamWriter(FILE_NAME, False)
+            Dim objWriter As New System.IO.StreamWriter(fullFileName, False)
 
             objWriter.WriteLine("SplitUpDown=" & SplitUpDown.ToString("#0.00000", serverCultureInfo))
             objWriter.WriteLine("SplitTop=" & SplitTop.ToString("#0.00000", serverCultureInfo))

@@ -145,8 +145,8 @@ Public Class newLineGraph
 
         g.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
 
-        Dim m, x1 As Single
-        Dim minY, maxY, minX, maxX As Single
+        Dim m, yOffset1 As Single
+        Dim yStep, yLabel, minX, maxX As Single
         Dim slope As Single
         Dim i, iDiv, iStep1 As Integer
         Dim labelsFit As Single
@@ -230,31 +230,31 @@ Public Class newLineGraph
         ' (3.85 rounded).
         iDiv = labelsFit / 4
         Dim penLine As New Pen(Color.DarkGray, 1)
-        Dim grayBrush = New SolidBrush(Color.Black)
+        Dim labelBrush = New SolidBrush(Color.Black)
 
         penLine.DashStyle = Drawing2D.DashStyle.Dash
         Dim deltaPix As Single = VertLineLength / iDiv
-        ' minY is the value step per division and maxY is the running label value. For a range of
+        ' yStep is the value step per division and yLabel is the running label value. For a range of
         ' 0 to 100 with iDiv 4 the inner labels read 25, 50 and 75. The two ends are labelled
         ' separately below.
-        minY = (minMax1.Y - minMax1.X) / iDiv
-        maxY = minY
+        yStep = (minMax1.Y - minMax1.X) / iDiv
+        yLabel = yStep
 
         strSize = g.MeasureString(FormatNumber(minMax1.X, decPlaces), font, pbLineChart.Height)
         w = strSize.Width
         ' Labels are right-aligned 5 px left of the axis and raised half a label height so they
         ' sit centred on their line.
-        g.DrawString(FormatNumber(minMax1.X, decPlaces), font, grayBrush, LeftMargin - w - 5, pbLineChart.Height - BaseMargin - labelHeight / 2)
+        g.DrawString(FormatNumber(minMax1.X, decPlaces), font, labelBrush, LeftMargin - w - 5, pbLineChart.Height - BaseMargin - labelHeight / 2)
         strSize = g.MeasureString(FormatNumber(minMax1.Y, decPlaces), font, pbLineChart.Height)
         w = strSize.Width
-        g.DrawString(FormatNumber(minMax1.Y, decPlaces), font, grayBrush, LeftMargin - w - 5, TopMargin - labelHeight / 2)
+        g.DrawString(FormatNumber(minMax1.Y, decPlaces), font, labelBrush, LeftMargin - w - 5, TopMargin - labelHeight / 2)
 
-        maxY = minMax1.X + minY
+        yLabel = minMax1.X + yStep
         For i = 1 To iDiv - 1
-            strSize = g.MeasureString(FormatNumber(maxY, decPlaces), font, pbLineChart.Height)
+            strSize = g.MeasureString(FormatNumber(yLabel, decPlaces), font, pbLineChart.Height)
             w = strSize.Width
-            g.DrawString(FormatNumber(maxY, decPlaces), font, grayBrush, LeftMargin - w - 5, pbLineChart.Height - BaseMargin - i * deltaPix - labelHeight / 2)
-            maxY += minY
+            g.DrawString(FormatNumber(yLabel, decPlaces), font, labelBrush, LeftMargin - w - 5, pbLineChart.Height - BaseMargin - i * deltaPix - labelHeight / 2)
+            yLabel += yStep
         Next
 
         ReDim pointX(nPoints)
@@ -272,7 +272,7 @@ Public Class newLineGraph
         ' Same stepping as the full charts, so rotated labels do not overlap.
         iStep1 = 2 + CInt(iLabels1 / deltaPixX)
         For i = iStart To iEnd Step iStep1
-            g.DrawString(Keys(i), font, grayBrush, pointX(i), pbLineChart.Height - BaseMargin + 2, strFormat)
+            g.DrawString(Keys(i), font, labelBrush, pointX(i), pbLineChart.Height - BaseMargin + 2, strFormat)
         Next
 
         Dim penLine1 As Pen = New Pen(clr2, 5)
@@ -289,18 +289,18 @@ Public Class newLineGraph
         brush1 = New SolidBrush(clr2)
 
         ' slope is negative so that larger values sit higher: y = TopMargin + slope * (v - max).
-        ' With TopMargin 10, VertLineLength 200 and a range of 0 to 100, slope is -2 and x1 is
+        ' With TopMargin 10, VertLineLength 200 and a range of 0 to 100, slope is -2 and yOffset1 is
         ' 210, so 100 maps to 10, 0 maps to 210 and 25 maps to 160.
         slope = VertLineLength / (minMax1.X - minMax1.Y)
-        x1 = TopMargin - slope * minMax1.Y
+        yOffset1 = TopMargin - slope * minMax1.Y
 
         Dim points(3) As Point
         Dim colors() As Color = {clr1, clr2}
 
         For i = iStart + 1 To iEnd
-            g.DrawEllipse(penDot1, pointX(i) - penLine1.Width / 2, x1 + slope * val1(i) - penLine1.Width / 2, penLine1.Width, penLine1.Width)
-            g.FillEllipse(brush1, pointX(i) - penLine1.Width / 2, x1 + slope * val1(i) - penLine1.Width / 2, penLine1.Width, penLine1.Width)
-            g.DrawLine(penLine1, pointX(i - 1), x1 + slope * val1(i - 1), pointX(i), x1 + slope * val1(i))
+            g.DrawEllipse(penDot1, pointX(i) - penLine1.Width / 2, yOffset1 + slope * val1(i) - penLine1.Width / 2, penLine1.Width, penLine1.Width)
+            g.FillEllipse(brush1, pointX(i) - penLine1.Width / 2, yOffset1 + slope * val1(i) - penLine1.Width / 2, penLine1.Width, penLine1.Width)
+            g.DrawLine(penLine1, pointX(i - 1), yOffset1 + slope * val1(i - 1), pointX(i), yOffset1 + slope * val1(i))
 
             ' Each segment is filled as a four-corner polygon from 2 px below the base line up to
             ' the line. The corners go bottom-left, top-left, top-right, bottom-right so the
@@ -308,11 +308,11 @@ Public Class newLineGraph
             points(0).X = pointX(i - 1)
             points(0).Y = pbLineChart.Height - BaseMargin + 2
             points(1).X = pointX(i - 1)
-            points(1).Y = x1 + slope * val1(i - 1)
+            points(1).Y = yOffset1 + slope * val1(i - 1)
             points(3).X = pointX(i)
             points(3).Y = pbLineChart.Height - BaseMargin + 2
             points(2).X = pointX(i)
-            points(2).Y = x1 + slope * val1(i)
+            points(2).Y = yOffset1 + slope * val1(i)
 
             pthGrBrush = New PathGradientBrush(points)
             pthGrBrush.CenterColor = clr1
@@ -343,8 +343,8 @@ Public Class newLineGraph
         g.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
         g.Clear(Color.LightYellow)
 
-        Dim m, x1 As Single
-        Dim minY, maxY, minX, maxX As Single
+        Dim m, yOffset1 As Single
+        Dim yStep, yLabel, minX, maxX As Single
         Dim slope As Single
         Dim i, iDiv, iLabels1, iSpacingDotsX, deltaY As Integer
         Dim labelsFit As Single
@@ -422,30 +422,30 @@ Public Class newLineGraph
         ' nearest. A 200 px axis with 13 px labels gives iDiv 4.
         iDiv = labelsFit / 4
         Dim penLine As New Pen(Color.DarkGray, 1)
-        Dim grayBrush = New SolidBrush(Color.Black)
+        Dim labelBrush = New SolidBrush(Color.Black)
 
         penLine.DashStyle = Drawing2D.DashStyle.Dash
         Dim deltaPix As Single = VertLineLength / iDiv
-        ' minY is the value step per division and maxY is the running label value. For 0 to 100
+        ' yStep is the value step per division and yLabel is the running label value. For 0 to 100
         ' with iDiv 4 the inner labels read 25, 50 and 75.
-        minY = (minMax1.Y - minMax1.X) / iDiv
-        maxY = minY
+        yStep = (minMax1.Y - minMax1.X) / iDiv
+        yLabel = yStep
 
         strSize = g.MeasureString(FormatNumber(minMax1.X, decPlaces), font, pbLineChart.Height)
         w = strSize.Width
-        g.DrawString(FormatNumber(minMax1.X, decPlaces), font, grayBrush, LeftMargin - w - 5, pbLineChart.Height - BaseMargin - labelHeight / 2)
+        g.DrawString(FormatNumber(minMax1.X, decPlaces), font, labelBrush, LeftMargin - w - 5, pbLineChart.Height - BaseMargin - labelHeight / 2)
         strSize = g.MeasureString(FormatNumber(minMax1.Y, decPlaces), font, pbLineChart.Height)
         w = strSize.Width
-        g.DrawString(FormatNumber(minMax1.Y, decPlaces), font, grayBrush, LeftMargin - w - 5, TopMargin - labelHeight / 2)
+        g.DrawString(FormatNumber(minMax1.Y, decPlaces), font, labelBrush, LeftMargin - w - 5, TopMargin - labelHeight / 2)
 
-        maxY = minMax1.X + minY
+        yLabel = minMax1.X + yStep
         For i = 1 To iDiv - 1
             g.DrawLine(Pens.Black, LeftMargin - 5, pbLineChart.Height - BaseMargin - i * deltaPix, LeftMargin, pbLineChart.Height - BaseMargin - i * deltaPix)
             g.DrawLine(penLine, LeftMargin + 1, pbLineChart.Height - BaseMargin - i * deltaPix, pbLineChart.Width - RightMargin, pbLineChart.Height - BaseMargin - i * deltaPix)
-            strSize = g.MeasureString(FormatNumber(maxY, decPlaces), font, pbLineChart.Height)
+            strSize = g.MeasureString(FormatNumber(yLabel, decPlaces), font, pbLineChart.Height)
             w = strSize.Width
-            g.DrawString(FormatNumber(maxY, decPlaces), font, grayBrush, LeftMargin - w - 5, pbLineChart.Height - BaseMargin - i * deltaPix - labelHeight / 2)
-            maxY += minY
+            g.DrawString(FormatNumber(yLabel, decPlaces), font, labelBrush, LeftMargin - w - 5, pbLineChart.Height - BaseMargin - i * deltaPix - labelHeight / 2)
+            yLabel += yStep
         Next
 
         ReDim pointX(nPoints)
@@ -466,7 +466,7 @@ Public Class newLineGraph
         iSpacingDotsX = 2 + CInt(iLabels1 / deltaPixX)
         For i = 0 To nPoints Step iSpacingDotsX
             g.DrawLine(penLine, pointX(i), pbLineChart.Height - BaseMargin, pointX(i), TopMargin)
-            g.DrawString(Keys(i), font, grayBrush, pointX(i), pbLineChart.Height - BaseMargin + 2, strFormat)
+            g.DrawString(Keys(i), font, labelBrush, pointX(i), pbLineChart.Height - BaseMargin + 2, strFormat)
         Next
 
         Dim penLine1 As Pen = New Pen(color1)
@@ -488,7 +488,7 @@ Public Class newLineGraph
         ' Negative slope puts the maximum at TopMargin and the minimum on the base line, at
         ' TopMargin + VertLineLength.
         slope = VertLineLength / (minMax1.X - minMax1.Y)
-        x1 = TopMargin - slope * minMax1.Y
+        yOffset1 = TopMargin - slope * minMax1.Y
 
         ReDim strVals(1)
         ' grdLabels is only touched when boolGrid is set, so it may be Nothing otherwise.
@@ -507,9 +507,9 @@ Public Class newLineGraph
         End If
 
         For i = 1 To nPoints
-            g.DrawEllipse(penDot1, pointX(i) - penLine1.Width / 2, x1 + slope * val1(i) - penLine1.Width / 2, penLine1.Width, penLine1.Width)
-            g.FillEllipse(brush1, pointX(i) - penLine1.Width / 2, x1 + slope * val1(i) - penLine1.Width / 2, penLine1.Width, penLine1.Width)
-            g.DrawLine(penLine1, pointX(i - 1), x1 + slope * val1(i - 1), pointX(i), x1 + slope * val1(i))
+            g.DrawEllipse(penDot1, pointX(i) - penLine1.Width / 2, yOffset1 + slope * val1(i) - penLine1.Width / 2, penLine1.Width, penLine1.Width)
+            g.FillEllipse(brush1, pointX(i) - penLine1.Width / 2, yOffset1 + slope * val1(i) - penLine1.Width / 2, penLine1.Width, penLine1.Width)
+            g.DrawLine(penLine1, pointX(i - 1), yOffset1 + slope * val1(i - 1), pointX(i), yOffset1 + slope * val1(i))
             If boolGrid Then
                 strVals(0) = Keys(i)
                 strVals(1) = FormatNumber(val1(i), decPlaces)
@@ -537,8 +537,8 @@ Public Class newLineGraph
 
         g.Clear(Color.LightYellow)
 
-        Dim m, x1, x2 As Single
-        Dim minY, maxY, minY2, maxY2, minX, maxX As Single
+        Dim m, yOffset1, yOffset2 As Single
+        Dim yStep, yLabel, yStep2, yLabel2, minX, maxX As Single
         Dim slope1, slope2 As Single
         Dim i, iDiv, iLabels1, iSpacingDotsX As Integer
         Dim labelsFit As Single
@@ -647,48 +647,48 @@ Public Class newLineGraph
         ' divisions.
         iDiv = labelsFit / 4
         Dim penLine As New Pen(Color.DarkGray, 1)
-        Dim grayBrush = New SolidBrush(Color.Black)
+        Dim labelBrush = New SolidBrush(Color.Black)
 
         penLine.DashStyle = Drawing2D.DashStyle.Dash
         Dim deltaPix As Single = (VertLineLength / iDiv)
-        ' minY and minY2 are the value steps per division for each axis, and maxY and maxY2 are
+        ' yStep and yStep2 are the value steps per division for each axis, and yLabel and yLabel2 are
         ' the running label values.
-        minY = (minMax1.Y - minMax1.X) / iDiv
-        maxY = minY
-        minY2 = (minMax2.Y - minMax2.X) / iDiv
-        maxY2 = minY2
+        yStep = (minMax1.Y - minMax1.X) / iDiv
+        yLabel = yStep
+        yStep2 = (minMax2.Y - minMax2.X) / iDiv
+        yLabel2 = yStep2
 
         strSize = g.MeasureString(FormatNumber(minMax1.X, decPlaces), font, pbLineChart.Height)
         w = strSize.Width
-        g.DrawString(FormatNumber(minMax1.X, decPlaces), font, grayBrush, LeftMargin - w - 5, pbLineChart.Height - BaseMargin - labelHeight / 2)
+        g.DrawString(FormatNumber(minMax1.X, decPlaces), font, labelBrush, LeftMargin - w - 5, pbLineChart.Height - BaseMargin - labelHeight / 2)
         strSize = g.MeasureString(FormatNumber(minMax1.Y, decPlaces), font, pbLineChart.Height)
         w = strSize.Width
-        g.DrawString(FormatNumber(minMax1.Y, decPlaces), font, grayBrush, LeftMargin - w - 5, TopMargin - labelHeight / 2)
+        g.DrawString(FormatNumber(minMax1.Y, decPlaces), font, labelBrush, LeftMargin - w - 5, TopMargin - labelHeight / 2)
 
         strSize = g.MeasureString(FormatNumber(minMax2.X, decPlaces), font, pbLineChart.Height)
         w = strSize.Width
         ' The right axis carries the second series' scale. It is drawn 5 px past the frame's right
         ' edge, which lies at LeftMargin + BaseLineLength.
-        g.DrawString(FormatNumber(minMax2.X, decPlaces), font, grayBrush, LeftMargin + BaseLineLength + 5, pbLineChart.Height - BaseMargin - labelHeight / 2)
+        g.DrawString(FormatNumber(minMax2.X, decPlaces), font, labelBrush, LeftMargin + BaseLineLength + 5, pbLineChart.Height - BaseMargin - labelHeight / 2)
         strSize = g.MeasureString(FormatNumber(minMax2.Y, decPlaces), font, pbLineChart.Height)
         w = strSize.Width
-        g.DrawString(FormatNumber(minMax2.Y, decPlaces), font, grayBrush, LeftMargin + BaseLineLength + 5, TopMargin - labelHeight / 2)
+        g.DrawString(FormatNumber(minMax2.Y, decPlaces), font, labelBrush, LeftMargin + BaseLineLength + 5, TopMargin - labelHeight / 2)
 
         'Draw in the lines
-        maxY = minMax1.X + minY
-        maxY2 = minMax2.X + minY2
+        yLabel = minMax1.X + yStep
+        yLabel2 = minMax2.X + yStep2
         For i = 1 To iDiv - 1
             g.DrawLine(Pens.Black, LeftMargin - 5, pbLineChart.Height - BaseMargin - i * deltaPix, LeftMargin, pbLineChart.Height - BaseMargin - i * deltaPix)
             g.DrawLine(penLine, LeftMargin + 1, pbLineChart.Height - BaseMargin - i * deltaPix, pbLineChart.Width - RightMargin, pbLineChart.Height - BaseMargin - i * deltaPix)
-            strSize = g.MeasureString(FormatNumber(maxY, decPlaces), font, pbLineChart.Height)
+            strSize = g.MeasureString(FormatNumber(yLabel, decPlaces), font, pbLineChart.Height)
             w = strSize.Width
-            g.DrawString(FormatNumber(maxY, decPlaces), font, grayBrush, LeftMargin - w - 5, pbLineChart.Height - BaseMargin - i * deltaPix - labelHeight / 2)
+            g.DrawString(FormatNumber(yLabel, decPlaces), font, labelBrush, LeftMargin - w - 5, pbLineChart.Height - BaseMargin - i * deltaPix - labelHeight / 2)
             g.DrawLine(Pens.Black, LeftMargin + BaseLineLength, pbLineChart.Height - BaseMargin - i * deltaPix, LeftMargin + BaseLineLength + 5, pbLineChart.Height - BaseMargin - i * deltaPix)
-            strSize = g.MeasureString(FormatNumber(maxY2, decPlaces), font, pbLineChart.Height)
+            strSize = g.MeasureString(FormatNumber(yLabel2, decPlaces), font, pbLineChart.Height)
             w = strSize.Width
-            g.DrawString(FormatNumber(maxY2, decPlaces), font, grayBrush, LeftMargin + BaseLineLength + 5, pbLineChart.Height - BaseMargin - i * deltaPix - labelHeight / 2)
-            maxY += minY
-            maxY2 += minY2
+            g.DrawString(FormatNumber(yLabel2, decPlaces), font, labelBrush, LeftMargin + BaseLineLength + 5, pbLineChart.Height - BaseMargin - i * deltaPix - labelHeight / 2)
+            yLabel += yStep
+            yLabel2 += yStep2
         Next
 
         ReDim pointX(nPoints)
@@ -708,15 +708,15 @@ Public Class newLineGraph
         ' dashed line over the left axis.
         For i = iSpacingDotsX To nPoints Step iSpacingDotsX
             g.DrawLine(penLine, pointX(i), pbLineChart.Height - BaseMargin, pointX(i), TopMargin)
-            g.DrawString(Keys(i), font, grayBrush, pointX(i), pbLineChart.Height - BaseMargin + 2, strFormat)
+            g.DrawString(Keys(i), font, labelBrush, pointX(i), pbLineChart.Height - BaseMargin + 2, strFormat)
         Next
 
         ' Each series gets its own slope and offset, so each one spans the full height against its
         ' own axis.
         slope1 = VertLineLength / (minMax1.X - minMax1.Y)
-        x1 = TopMargin - slope1 * minMax1.Y
+        yOffset1 = TopMargin - slope1 * minMax1.Y
         slope2 = VertLineLength / (minMax2.X - minMax2.Y)
-        x2 = TopMargin - slope2 * minMax2.Y
+        yOffset2 = TopMargin - slope2 * minMax2.Y
 
         Dim penLine1 As Pen = New Pen(color1)
         penLine1.Width = penWidth
@@ -756,13 +756,13 @@ Public Class newLineGraph
         grdLabels.Rows.Add(strVals)
 
         For i = 1 To nPoints
-            g.DrawEllipse(penDot1, pointX(i) - penLine1.Width / 2, x1 + slope1 * val1(i) - penLine1.Width / 2, penLine1.Width, penLine1.Width)
-            g.FillEllipse(brush1, pointX(i) - penLine1.Width / 2, x1 + slope1 * val1(i) - penLine1.Width / 2, penLine1.Width, penLine1.Width)
-            g.DrawLine(penLine1, pointX(i - 1), x1 + slope1 * val1(i - 1), pointX(i), x1 + slope1 * val1(i))
+            g.DrawEllipse(penDot1, pointX(i) - penLine1.Width / 2, yOffset1 + slope1 * val1(i) - penLine1.Width / 2, penLine1.Width, penLine1.Width)
+            g.FillEllipse(brush1, pointX(i) - penLine1.Width / 2, yOffset1 + slope1 * val1(i) - penLine1.Width / 2, penLine1.Width, penLine1.Width)
+            g.DrawLine(penLine1, pointX(i - 1), yOffset1 + slope1 * val1(i - 1), pointX(i), yOffset1 + slope1 * val1(i))
 
-            g.DrawEllipse(penDot2, pointX(i) - penLine2.Width / 2, x2 + slope2 * val2(i) - penLine2.Width / 2, penLine2.Width, penLine2.Width)
-            g.FillEllipse(brush2, pointX(i) - penLine2.Width / 2, x2 + slope2 * val2(i) - penLine2.Width / 2, penLine2.Width, penLine2.Width)
-            g.DrawLine(penLine2, pointX(i - 1), x2 + slope2 * val2(i - 1), pointX(i), x2 + slope2 * val2(i))
+            g.DrawEllipse(penDot2, pointX(i) - penLine2.Width / 2, yOffset2 + slope2 * val2(i) - penLine2.Width / 2, penLine2.Width, penLine2.Width)
+            g.FillEllipse(brush2, pointX(i) - penLine2.Width / 2, yOffset2 + slope2 * val2(i) - penLine2.Width / 2, penLine2.Width, penLine2.Width)
+            g.DrawLine(penLine2, pointX(i - 1), yOffset2 + slope2 * val2(i - 1), pointX(i), yOffset2 + slope2 * val2(i))
 
             strVals(0) = Keys(i)
             strVals(1) = FormatNumber(val1(i), decPlaces)
