@@ -153,9 +153,7 @@ Public Class frmSecurity
         currText = Me.Text
         ' Polls the threads instead of joining them, so the title can show the remaining count
         ' while DoEvents keeps the window painting.
-        dg1.Enabled = False
-        btnDeciles.Enabled = False
-        cmbAverage.Enabled = False
+        enableGroupCalculations(False)
         While n > 0
             n = 0
             For Each t As Threading.Thread In thrList
@@ -178,9 +176,7 @@ Public Class frmSecurity
                 Next
             Next
         End With
-        dg1.Enabled = True
-        btnDeciles.Enabled = True
-        cmbAverage.Enabled = True
+        enableGroupCalculations(True)
         ' The title was overwritten with progress text, so it is restored before the form is
         ' shown.
         Me.Text = currText
@@ -970,9 +966,7 @@ Public Class frmSecurity
         Dim n As Integer = thrList.Count
         Dim currText As String
         currText = Me.Text
-        dg1.Enabled = False
-        btnDeciles.Enabled = False
-        cmbAverage.Enabled = False
+        enableGroupCalculations(False)
         While n > 0
             n = 0
             For Each t As Threading.Thread In thrList
@@ -1001,13 +995,21 @@ Public Class frmSecurity
                 Next
             Next
         End With
-        dg1.Enabled = True
-        btnDeciles.Enabled = True
-        cmbAverage.Enabled = True
+        enableGroupCalculations(True)
         Me.Text = currText
         fDecile.Show()
         fDecile.DataGrid1.AutoResizeColumns()
         fDecile.BringToFront()
+    End Sub
+
+    ''' <summary>
+    ''' While worker threads read dg1, the grid and the buttons that start another run are off, so
+    ''' neither a sort nor a second run can change the rows the threads read.
+    ''' </summary>
+    Private Sub enableGroupCalculations(ByVal enabled As Boolean)
+        dg1.Enabled = enabled
+        btnDeciles.Enabled = enabled
+        cmbAverage.Enabled = enabled
     End Sub
 
     Private Sub txtFind_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtFind.KeyUp

@@ -11,7 +11,6 @@ Partial Public Class frmValuation
     Inherits System.Windows.Forms.Form
 
     Private boolMarketUpdateOnly As Boolean
-    Private boolDownloadFailed As Boolean
 
     Private Sub btnExportExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExportExcel.Click
         Dim xlSheet As Excel.Worksheet
@@ -378,8 +377,7 @@ Partial Public Class frmValuation
         If chkAsync = CheckState.Checked Then
             downloadGARRERIADataAsync(strGARRERIAPath & stV & strFileName, lbl)
         Else
-            downloadGARRERIAData(strGARRERIAPath & stV & strFileName, lbl)
-            If boolDownloadFailed Then Exit Sub
+            If Not downloadGARRERIAData(strGARRERIAPath & stV & strFileName, lbl) Then Exit Sub
             setlabeltext(lbl, "GARRERIA Dataset successfully downloaded", Color.DarkRed, Color.White)
             autoSizeComboBox(cmbSecurity)
             initializeLists()
@@ -432,10 +430,10 @@ Partial Public Class frmValuation
 
     End Sub
 
-    Private Sub downloadGARRERIAData(ByVal strFileName As String, ByVal lbl As Label)
+    ''' <summary>False when the dataset could not be read or processed; the user has been told.</summary>
+    Private Function downloadGARRERIAData(ByVal strFileName As String, ByVal lbl As Label) As Boolean
         Dim wClient As New WebClient
         wClient.Proxy.Credentials = CredentialCache.DefaultCredentials
-        boolDownloadFailed = False
 
         Try
 
@@ -462,14 +460,14 @@ Partial Public Class frmValuation
                 cmbSecurity.SelectedIndex = 0
                 boolGARRERIAData = True
             End If
+            downloadGARRERIAData = True
 
         Catch ex As Exception
-            boolDownloadFailed = True
             myMsgBox("An error occurred while trying to read the GARRERIA Valuation Dataset file.  Please report the following error to GARRERIA: " & ex.ToString, MsgBoxStyle.Information)
         End Try
 
         wClient = Nothing
-    End Sub
+    End Function
 
     Private Sub DownloadProgress(ByVal sender As Object, ByVal e As DownloadProgressChangedEventArgs)
         ' Sizes are shown in KB, rounded by CInt. For example, 1536 bytes gives 1.5, shown as 2.
