@@ -538,6 +538,11 @@ Public Class frmDataEdit
                 ' Column 0 is the Field column.
                 Dim f As String = Me.dgFSA(0, downClick.RowIndex).Value
                 If Not cSec.hasRawValue(f) Then Exit Sub
+                ' Cleared without applying, so picking the same denominator as last time still
+                ' raises SelectedIndexChanged.
+                RemoveHandler tsCmbDenom.SelectedIndexChanged, AddressOf cbox_selected_index_changed
+                tsCmbDenom.SelectedIndex = -1
+                AddHandler tsCmbDenom.SelectedIndexChanged, AddressOf cbox_selected_index_changed
                 Me.ContextMenuStrip1.Show(Me.dgFSA, New Point(e.X, e.Y))
                 ' ContextMenuStrip.Show returns at once, so this is set before the user can pick
                 ' an item.

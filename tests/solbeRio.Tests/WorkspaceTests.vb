@@ -266,10 +266,16 @@ Public Class WorkspaceTests
     Public Sub EditAllDataChangesDenominatorsAndKeepsThemWhenOpenedAgain()
         Dim v As frmValuation = calculated()
         editData(v.EditAllDataToolStripMenuItem, Sub(f)
-                                                     Dim c As Rectangle = f.dgFSA.GetCellDisplayRectangle(f.dgFSA.Columns("Denominator").Index, rowOf(f.dgFSA, "Net Income"), False)
-                                                     GetType(Control).GetMethod("OnMouseUp", flags).Invoke(f.dgFSA, {New MouseEventArgs(MouseButtons.Left, 1, c.X + 2, c.Y + 2, 0)})
-                                                     f.tsCmbDenom.SelectedItem = "Shares Outstanding"
+                                                     Dim pickSharesOutstanding = Sub(field As String)
+                                                                                     Dim c As Rectangle = f.dgFSA.GetCellDisplayRectangle(f.dgFSA.Columns("Denominator").Index, rowOf(f.dgFSA, field), False)
+                                                                                     GetType(Control).GetMethod("OnMouseUp", flags).Invoke(f.dgFSA, {New MouseEventArgs(MouseButtons.Left, 1, c.X + 2, c.Y + 2, 0)})
+                                                                                     f.tsCmbDenom.SelectedItem = "Shares Outstanding"
+                                                                                 End Sub
+                                                     pickSharesOutstanding("Net Income")
                                                      Assert.Equal({"Shares Outstanding", "100.0000", "30.0000"}, cells(f, "Net Income", "Denominator", "Denominator Value", "Current Per Share Value"))
+                                                     ' The denominator picked last time is applied to another row too.
+                                                     pickSharesOutstanding("Sales")
+                                                     Assert.Equal({"Shares Outstanding", "100.0000", "50.0000"}, cells(f, "Sales", "Denominator", "Denominator Value", "Current Per Share Value"))
                                                  End Sub)
         editData(v.EditAllDataToolStripMenuItem, Sub(f)
                                                      Assert.Equal("Shares Outstanding", security("Stock A").getDefDenomName("Net Income"))
