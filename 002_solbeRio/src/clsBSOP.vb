@@ -382,11 +382,11 @@ Public ReadOnly Property typeCall() As Int32
         myArg = myArg / (myVolatility * Math.Sqrt(myMaturity))
         d2 = myArg - myVolatility * Math.Sqrt(myMaturity)
 
-        ' Any type code other than the call code takes the put branch.
+        ' Any type code other than the call code takes the put branch, whose rho is negative.
         If myOptionType = cTypeCallOption Then
             myValue = cumNorm(d2)
         Else
-            myValue = cumNorm(-d2)
+            myValue = -cumNorm(-d2)
         End If
 
         Return myStrikePrice * myMaturity * Math.Exp(-myRiskFree * myMaturity) * myValue
