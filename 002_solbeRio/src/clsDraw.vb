@@ -245,14 +245,15 @@ Public Class clsDraw
             arrBarStart(i) = arrBarStart(i - 1) + barWidth
             arrSum(i) = 0
         Next
+        arrBarStart(nBars + 1) = data(nData)
 
 
-        ' Counts start out cumulative: arrSum(j) holds how many values are at or below edge j.
-        ' Example: data 1,2,3,4,5 with 4 bars gives width 1, edges 1,2,3,4 and cumulative counts
-        ' 1,2,3,4.
+        ' Counts start out cumulative: arrSum(j) holds how many values are at or below the top
+        ' edge of bar j, the start of bar j + 1. Example: data 1,2,3,4,5 with 4 bars gives width
+        ' 1, top edges 2,3,4,5 and cumulative counts 2,3,4,5.
         For j = 1 To nBars
             For i = 1 To nData
-                If data(i) <= arrBarStart(j) Then
+                If data(i) <= arrBarStart(j + 1) Then
                     arrSum(j) += 1
                 End If
             Next
