@@ -12,4 +12,7 @@ Public Class clsModelDivROA2
     Public Overrides Function hasDetails() As Boolean
         Return True
     End Function
+    Public Overrides Sub showDetails(ByVal cSecurity As clsSecurity, ByVal frm As frmSupport, ByVal strLabel As String)
+        Call twoStageDetails(cSecurity, frm, True, strLabel)
+    End Sub
 End Class
