@@ -130,7 +130,7 @@ Public Class clsREOneStageModel
 
         Dim reBV As Single
         reBV = CEPS1 - g * bv
-        myEr = reBV / xPrice + myRE_G
+        myEr = reBV / xPrice + g
         If (Not Single.IsNaN(myEr)) Then
             varArray(9, 1) = FormatNumber(myEr, 4)
         Else
